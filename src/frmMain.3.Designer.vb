@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TimerPeriodicDeviceTest As System.Windows.Forms.Timer
+    Friend WithEvents RemoveAnimationFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetPasswordToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PharmacyOnDutyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemResetDevice As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CheckSignalStrengthToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxFlashing As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tmrFrameRate As System.Windows.Forms.Timer
+    Friend WithEvents SummerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBox4_cross As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox_text As System.Windows.Forms.PictureBox
+    Friend WithEvents CheckBoxBlueFrame As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents DeviceFirmwareVersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblScnNameOpen As System.Windows.Forms.Label
+    Friend WithEvents txtScnNameOpen As System.Windows.Forms.TextBox
+    Friend WithEvents lblScnNameClosed As System.Windows.Forms.Label
+    Friend WithEvents txtScnNameClosed As System.Windows.Forms.TextBox
+    Friend WithEvents lblScnNameDuty As System.Windows.Forms.Label
+    Friend WithEvents txtScnNameDuty As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxScenario4 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblScnName4 As System.Windows.Forms.Label
+    Friend WithEvents txtScnName4 As System.Windows.Forms.TextBox
+    Friend WithEvents ListViewScenario4 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ButtonRemoveAll4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemove4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonBottom4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonTop4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonDown4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonUp4 As System.Windows.Forms.Button
+    Friend WithEvents CheckBoxPreviewScenario4 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxScenario5 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblScnName5 As System.Windows.Forms.Label
+    Friend WithEvents txtScnName5 As System.Windows.Forms.TextBox
+    Friend WithEvents ListViewScenario5 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ButtonRemoveAll5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRemove5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonBottom5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonTop5 As System.Windows.Forms.Button
+    Friend WithEvents ButtonDown5 As System.Windows.Forms.Button
+End Class
