@@ -12,6 +12,16 @@ Public Class clsGraphic
     Public grph_Data As String
 
     ''' <summary>
+    ''' The frame types that getBitmapFromString draws.
+    ''' </summary>
+    Public Enum enumGraphicType
+        graphicType_BlackWithAlpha = 1      'Monochrome
+        graphicType_GreenWithoutAlpha = 2   'Grayscale
+        graphicType_CustomColor = 3         'Rgbcolor
+        graphicType_EndOfFilling = 4
+    End Enum
+
+    ''' <summary>
     ''' The bitmap is grph_Width*zoom by grph_Height*zoom pixels. Type 1 uses one bit per pixel, and
     ''' types 2 and 3 use two hex digits per pixel.
     ''' </summary>
@@ -198,7 +208,7 @@ Public Class clsGraphic
                                         ' The pair is an index into frmMain.clrObjAr, and the
                                         ' pixel takes that button's BackColor. If the lookup
                                         ' fails, the cell is left unpainted.
-                                        Dim clrObj As System.Windows.Forms.ToolStripButton = frmMain.clrObjAr.Item(conv)
+                                        Dim clrObj As System.Windows.Forms.ToolStripButton = frmMain.clrObjAr(conv)
                                         Dim clr As System.Drawing.Color = clrObj.BackColor
                                         bmFbC.SetPixel(j + x, i + y, clr)
                                     Catch ex As Exception

@@ -22,7 +22,7 @@ Partial Public Class frmMain
     Dim txtboxLineSelected As Integer = 1
     Dim ExitFlag As Boolean = False
     Dim tabFlag As Integer = 1
-    Dim dotOnEmpty As Boolean = True
+    Public dotOnEmpty As Boolean = True
     Dim tempMMDLs As ArrayList = New ArrayList
 
     ' -----------------------------------------

@@ -105,7 +105,7 @@ Partial Public Class frmProgress
                     tmpcmdGP = "XC" + multiNumber + "0000"
                 Case "48_G_Advance"
                     tmpcmdGP = "XC" + multiNumber + "0000"
-                    If frmMain.PelroVexFlag Then
+                    If frmMain.AdvancePharmacyFlag Then
                         j = "[pt40o0][xy,1,1,160,16][jp2][jl2][a33]" + "[np]" + j
                     End If
                 Case "36_G"

@@ -16,6 +16,8 @@ Module mdlCommPort
     Friend WithEvents TimerReadCommPort As New Timers.Timer
     Public opt As Boolean = False
     Public tmpSTR As String = New String(CType("", Char()))
+    'Language of the texts sent to the device (frmProgress.localizeData)
+    Public currentLanguage As String = "el"
 
 
     ''' <summary>
