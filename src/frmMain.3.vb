@@ -88,6 +88,7 @@ Partial Public Class frmMain
         device.BTCommunication = My.Settings.BTCommunication
 
         SummerToolStripMenuItem.Checked = My.Settings.Daylight
+        DaylightSavingTime = My.Settings.Daylight
         ' The cursor stays busy through the connection test. frmMain_Activated puts it back to
         ' Default.
         Me.Cursor = Cursors.WaitCursor

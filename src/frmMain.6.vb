@@ -61,9 +61,10 @@ Partial Public Class frmMain
                 device.connectDevice(True, False)
             End If
 
-            ' Slots 1 to 100 are checked, and any slot whose entry is Nothing is skipped.
+            ' Library slots 1 to 100 (animationFile(0) to animationFile(99)) are checked, and any
+            ' slot whose entry is Nothing is skipped.
             For i As Integer = 1 To 100
-                If Not animationFile(i) Is Nothing Then
+                If Not animationFile(i - 1) Is Nothing Then
                     ' Asks the device for slot i under flash:\G\. The slot passes only when the
                     ' reply contains the CRC taken from animationFile(i - 1) in hex.
                     Dim message As String = Chr(1) & "Z00" & Chr(2) & "GRflash:\G\" & i & ".adf" & Chr(4)

@@ -249,7 +249,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub SychnorizeAnimationLibraryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SychnorizeAnimationLibraryToolStripMenuItem.Click
-
+        Me.Cursor = Cursors.WaitCursor
+        If SyncAnimationsWithCross() Then
+            MsgBox("Η βιβλιοθήκη απεικονίσεων είναι συγχρονισμένη με τη συσκευή.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Η βιβλιοθήκη απεικονίσεων δεν είναι συγχρονισμένη με τη συσκευή.", MsgBoxStyle.Exclamation)
+        End If
+        Me.Cursor = Cursors.Default
     End Sub
 
     Function getFolderSize() As Long
@@ -378,32 +384,27 @@ Partial Public Class frmMain
     Sub deleteEntryFromMMDLs(ByVal description As String)
         Dim i As Integer = 0
         While i < MMDLsOpen.Count
-            If MMDLsOpen.Item(i).Description = description Then MMDLsOpen.RemoveAt(i)
-            i += 1
+            If MMDLsOpen.Item(i).Description = description Then MMDLsOpen.RemoveAt(i) Else i += 1
         End While
 
         i = 0
         While i < MMDLsClosed.Count
-            If MMDLsClosed.Item(i).Description = description Then MMDLsClosed.RemoveAt(i)
-            i += 1
+            If MMDLsClosed.Item(i).Description = description Then MMDLsClosed.RemoveAt(i) Else i += 1
         End While
 
         i = 0
         While i < MMDLsOnDuty.Count
-            If MMDLsOnDuty.Item(i).Description = description Then MMDLsOnDuty.RemoveAt(i)
-            i += 1
+            If MMDLsOnDuty.Item(i).Description = description Then MMDLsOnDuty.RemoveAt(i) Else i += 1
         End While
 
         i = 0
         While i < MMDLs4.Count
-            If MMDLs4.Item(i).Description = description Then MMDLs4.RemoveAt(i)
-            i += 1
+            If MMDLs4.Item(i).Description = description Then MMDLs4.RemoveAt(i) Else i += 1
         End While
 
         i = 0
         While i < MMDLs5.Count
-            If MMDLs5.Item(i).Description = description Then MMDLs5.RemoveAt(i)
-            i += 1
+            If MMDLs5.Item(i).Description = description Then MMDLs5.RemoveAt(i) Else i += 1
         End While
 
     End Sub
@@ -449,10 +450,10 @@ Partial Public Class frmMain
             If tempString2.IndexOf("FileInMemoryDoesNotExist.madf") > 0 Then
                 Dim tempIndex As Integer = tempString2.IndexOf("=")
                 Dim tempNumberLokal As Integer = CInt(tempString2.Substring(9, tempIndex - 9))
-                Return tempNumberLokal + 100
+                Return tempNumberLokal
             End If
         Next
-        Dim tempCount As Integer = tempList.Count + 101
+        Dim tempCount As Integer = tempList.Count + 1
         Return tempCount
     End Function
 

@@ -179,7 +179,8 @@ Module Sign
         Return Hex(value).PadLeft(2, "0"c)
     End Function
 
+    ''' <summary>File data (WN) is cut to its start and length; control characters show as |.</summary>
     Function Shorten(ByVal s As String) As String
-        Return If(s.Length > 60, s.Substring(0, 60) & "...(" & s.Length & ")", s).Replace(ETX, "|"c).Replace(EOT, "|"c).Replace(SOH, "|"c).Replace(STX, "|"c)
+        Return If(s.StartsWith("WN") AndAlso s.Length > 60, s.Substring(0, 60) & "...(" & s.Length & ")", s).Replace(ETX, "|"c).Replace(EOT, "|"c).Replace(SOH, "|"c).Replace(STX, "|"c)
     End Function
 End Module

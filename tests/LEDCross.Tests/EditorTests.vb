@@ -35,7 +35,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub StartShowsTheWindowTheLibraryAndNoSign()
-        Dim m = Main()
+        StopSign()
+        Dim m = Restart()
         Run(Sub()
                 Assert.Equal(5, m.tabPagesMode.TabCount)
                 Assert.Equal({"Κείμενο", "Blank"}, m.ComboBoxAnimationLibrary.Items.Cast(Of String).ToArray())

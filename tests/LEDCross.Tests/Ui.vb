@@ -47,7 +47,8 @@ Public Module Ui
                     pending.RemoveAt(i)
                 End If
             End SyncLock
-            If act IsNot Nothing Then act(f)
+            ' Run after this tick, so that the timer can answer message boxes the action opens.
+            If act IsNot Nothing Then host.BeginInvoke(act, f)
         Next
     End Sub
 
@@ -73,8 +74,12 @@ Public Module Ui
 
     ''' <summary>The next time a form of type T is open, the action answers it.</summary>
     Public Sub OnDialog(Of T As Form)(ByVal action As Action(Of T))
+        OnDialog(GetType(T), Sub(f) action(DirectCast(f, T)))
+    End Sub
+
+    Public Sub OnDialog(ByVal formType As Type, ByVal action As Action(Of Form))
         SyncLock pending
-            pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
+            pending.Add(New KeyValuePair(Of Type, Action(Of Form))(formType, action))
         End SyncLock
     End Sub
 
