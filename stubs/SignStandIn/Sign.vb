@@ -1,7 +1,8 @@
 ' Stand-in for an LED cross sign, for running and testing LEDCross without the hardware.
 ' It reads the frames that LEDCross sends over the serial line (the far end of a pty pair), keeps
 ' the state a sign keeps (password, brightness, clock, packet counter, text messages and files)
-' and answers the queries of ../../../shared/device-protocol.md for the addresses it is started with.
+' and answers the queries that the program's code expects (shared/device-protocol.md) for the
+' addresses it is started with.
 ' Usage: mono SignStandIn.exe <pty path> [address ...]   (default address 01)
 ' It prints one line for each command it handles.
 Imports System.IO
