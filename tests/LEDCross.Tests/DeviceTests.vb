@@ -39,12 +39,14 @@ Public Class DeviceTests
         Return String.Concat(log.Where(Function(l) l.StartsWith("01 WTC" & nn)).Select(Function(l) l.Substring(12)))
     End Function
 
-    ''' <summary>Picks a library file in the file dialog and adds it with the Communication menu.</summary>
-    Private Shared Sub AddLibraryFile(ByVal m As frmMain, ByVal source As String, ByVal name As String)
+    ''' <summary>Picks a library file in the file dialog and adds it with the Communication menu, or with the given button.</summary>
+    Private Shared Sub AddLibraryFile(ByVal m As frmMain, ByVal source As String, ByVal name As String, Optional ByVal button As Button = Nothing)
         Dim file = Path.Combine(Path.GetTempPath(), name)
         IO.File.Copy(Path.Combine(Library, source), file, True)
         ChooseFile(m.ofdFirmwareFile, file)
-        Run(Sub() m.AddNewAnimationFileToolStripMenuItem.PerformClick())
+        Run(Sub()
+                If button Is Nothing Then m.AddNewAnimationFileToolStripMenuItem.PerformClick() Else button.PerformClick()
+            End Sub)
     End Sub
 
     ''' <summary>Runs a job that changes the animation library, then puts the library back as shipped.</summary>
@@ -360,10 +362,7 @@ Public Class DeviceTests
                               Run(Sub() adv.btnGetFW.PerformClick())
                               Assert.Equal("LC-4.12", Run(Function() adv.lblFWVers.Text))
 
-                              Dim file = Path.Combine(Path.GetTempPath(), "Star.cadf")
-                              IO.File.Copy(Path.Combine(Library, "Anim1.cadf"), file, True)
-                              ChooseFile(m.ofdFirmwareFile, file)
-                              Run(Sub() adv.btnUploadAnim.PerformClick())
+                              AddLibraryFile(m, "Anim1.cadf", "Star.cadf", adv.btnUploadAnim)
                               Assert.Contains(Received(), Function(l) l.StartsWith("01 WNflash:\G\2.adf FFFF"))
                               Run(Sub()
                                       Assert.Equal("Star", adv.cmbAnim.Items(2))

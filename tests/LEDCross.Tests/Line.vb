@@ -10,6 +10,10 @@ Public Module Line
     Private sign As Process
     Private ReadOnly log As New List(Of String)
 
+    Sub New()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() StopSign()
+    End Sub
+
     Public Sub StartSign(ParamArray addresses As String())
         StopSign()
         socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM1 pty,raw,echo=0,link=SIGN") With {.UseShellExecute = False})
