@@ -9,13 +9,10 @@ Public Class ClassRs232
 
     Public Enum DataParity
         Parity_None = 0
-        Parity_Odd = 1
-        Parity_Even = 2
     End Enum
 
     Public Enum DataStopBit
         StopBit_1 = 1
-        StopBit_2 = 2
     End Enum
 
     Private mPort As SerialPort
@@ -27,7 +24,6 @@ Public Class ClassRs232
         mPort.ReadBufferSize = bufferSize
         mPort.WriteBufferSize = bufferSize
         mPort.ReadTimeout = timeout
-        mPort.Encoding = System.Text.Encoding.GetEncoding(28591)
         mPort.Open()
     End Sub
 
@@ -53,17 +49,12 @@ Public Class ClassRs232
 
     Public Function Read(ByVal count As Integer) As Integer
         ReDim InputStream(count - 1)
-        Dim got As Integer = 0
         Try
-            Do While got < count
-                Dim n As Integer = mPort.Read(InputStream, got, count - got)
-                If n <= 0 Then Exit Do
-                got += n
-            Loop
+            Dim got As Integer = mPort.Read(InputStream, 0, count)
+            If got > 0 Then Return got
         Catch ex As TimeoutException
         End Try
-        If got = 0 Then Return -1
-        Return got
+        Return -1
     End Function
 
     Public Sub ClearInputBuffer()
