@@ -210,6 +210,8 @@ Public Class clsAnimationFile
         framesSize.Height = "&H" & reverseBigIndianHexString(fileContent.Substring(4, 4), 4)
         fileFrameRate = "&H" & reverseBigIndianHexString(fileContent.Substring(8, 4), 4)
         fileFramesCount = "&H" & reverseBigIndianHexString(fileContent.Substring(12, 4), 4)
+        frameRate = fileFrameRate
+        framesCount = fileFramesCount
         fileContent = fileContent.Remove(0, 16)
         While (fileContent.Length > 0)
 
@@ -259,6 +261,7 @@ Public Class clsAnimationFile
             aGraphic.grph_Height = 48
 
             FRAMES.Add(aFrame)
+            tmpnumber += 1
             fileContent = fileContent.Remove(0, 16)
         End While
     End Sub

@@ -328,7 +328,7 @@ Public Class clsDevice
                     End If
                 Else
                     If ch <> Chr(4) Then
-                        Retries = Timeout
+                        Retries = ReadTimeout
                         tcpPacketReturnValue = tcpPacketReturnValue & ch
                     Else
                         Exit Do
@@ -464,9 +464,11 @@ Public Class clsDevice
         Dim strFlaixeis2 As String
         Dim strFlaixeis3 As String
         ' These packets always go to address 00, not to Address. Fields are zero-padded decimal.
-        ' Example: 14:05:09 is sent as "140509", and the date ends with the DayOfWeek value.
-        strFlaixeis1 = Chr(1) & "Z00" & Chr(2) & "SDT" & convHex(Date.Now.Hour, 2) & convHex(Date.Now.Minute, 2) & convHex(Date.Now.Second, 2) & Chr(4)
-        strFlaixeis2 = Chr(1) & "Z00" & Chr(2) & "SDD" & convHex(Date.Now.Day, 2) & convHex(Date.Now.Month, 2) & convHex(Date.Now.Year, 4) & Date.Now.DayOfWeek & Chr(4)
+        ' Example: 14:05:09 is sent as "140509", and the date ends with the DayOfWeek value. All
+        ' fields come from one reading of the clock.
+        Dim clockNow As Date = Date.Now
+        strFlaixeis1 = Chr(1) & "Z00" & Chr(2) & "SDT" & convHex(clockNow.Hour, 2) & convHex(clockNow.Minute, 2) & convHex(clockNow.Second, 2) & Chr(4)
+        strFlaixeis2 = Chr(1) & "Z00" & Chr(2) & "SDD" & convHex(clockNow.Day, 2) & convHex(clockNow.Month, 2) & convHex(clockNow.Year, 4) & clockNow.DayOfWeek & Chr(4)
         Dim bDst As Char = "1"
         ' Any value other than 0 or 255 keeps the default "1".
         Select Case frmMain.DaylightSavingTime

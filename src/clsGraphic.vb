@@ -78,7 +78,7 @@ Public Class clsGraphic
                     ' At larger zoom, running out of bits throws, and the outer Catch returns the
                     ' partly drawn bitmap.
                     If str.Length < bmFb.Height * bmFb.Width And zoom = 1 Then
-                        For z As Int16 = str.Length To bmFb.Height * bmFb.Width
+                        For z As Integer = str.Length To bmFb.Height * bmFb.Width
                             str = str + "0"
                         Next
                     End If
@@ -129,7 +129,7 @@ Public Class clsGraphic
                         t = 1
                     End If
                     If strG.Length < bmFbG.Height * bmFbG.Width * 2 And zoom = 1 Then
-                        For z As Int16 = strG.Length To bmFbG.Height * bmFbG.Width
+                        For z As Integer = strG.Length To bmFbG.Height * bmFbG.Width * 2
                             strG = strG + "0"
                         Next
                     End If
@@ -194,7 +194,7 @@ Public Class clsGraphic
                         t = 1
                     End If
                     If str.Length < bmFbC.Height * bmFbC.Width * 2 And zoom = 1 Then
-                        For z As Int16 = str.Length To bmFbC.Height * bmFbC.Width
+                        For z As Integer = str.Length To bmFbC.Height * bmFbC.Width * 2
                             str = str + "0"
                         Next
                     End If

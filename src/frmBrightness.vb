@@ -82,7 +82,8 @@ Public Class frmBrightness
             Me.Cursor = Cursors.Default
         Catch excError As Exception
             Application.DoEvents()
-            ' Any failure drops the connection; the address is still restored below.
+            ' Any failure is shown and drops the connection; the address is still restored below.
+            MsgBox(excError.Message)
             frmMain.device.disconnectDevice(True)
             Application.DoEvents()
         End Try
@@ -99,45 +100,49 @@ Public Class frmBrightness
         Dim tempval As Integer
         Dim cmdStr2 As String = Chr(1) & "Z" & frmMain.device.Address & Chr(2) & "F%L" & Chr(4)
 
-        If Not frmMain.device.DevConnected Then
-            frmMain.device.connectDevice(True, False)
-            Application.DoEvents()
+        ' The address is put back however the reading ends, a failed or malformed reply included.
+        Try
             If Not frmMain.device.DevConnected Then
-                frmMain.device.Address = tempAdd
-                Exit Sub
+                frmMain.device.connectDevice(True, False)
+                Application.DoEvents()
+                If Not frmMain.device.DevConnected Then
+                    frmMain.device.Address = tempAdd
+                    Exit Sub
+                End If
+                Threading.Thread.Sleep(200)
             End If
-            Threading.Thread.Sleep(200)
-        End If
-        tempResp = frmMain.device.readFromDevice(cmdStr1)
-        tempResp = tempResp.Substring(tempResp.IndexOf(Chr(2)) + 1, tempResp.IndexOf(Chr(3)) - tempResp.IndexOf(Chr(2)))
-
-
-        ' The reply holds the level in two hex digits and then the mode: "00" is manual, "22"
-        ' automatic, and "11" leaves both radio buttons as they are.
-        If tempResp.Substring(0, 2) = "E%" Then
-            tempval = "&H" & tempResp.Substring(2, 2)
-            ' The parsed level must lie within 1 to 16, the track bar range.
-            TrackBarManualBrightnessLevel.Value = tempval
-            JojoStr = tempResp.Substring(4, 2)
-            Select Case JojoStr
-                Case "00" : RadioButtonManual.Checked = True
-                Case "11"
-                Case "22" : RadioButtonAutomatic.Checked = True
-            End Select
-
-            tempResp = frmMain.device.readFromDevice(cmdStr2)
+            tempResp = frmMain.device.readFromDevice(cmdStr1)
             tempResp = tempResp.Substring(tempResp.IndexOf(Chr(2)) + 1, tempResp.IndexOf(Chr(3)) - tempResp.IndexOf(Chr(2)))
 
-            ' The reply holds the lower limit in hex at characters 3–4 and the upper limit at 6–7.
-            If tempResp.Substring(0, 3) = "E%L" Then
-                tempval = "&H" & tempResp.Substring(3, 2)
-                TrackBarAutoMinLevel.Value = tempval
-                tempval = "&H" & tempResp.Substring(6, 2)
-                TrackBarAutoMaxLevel.Value = tempval
-            End If
 
-        End If
-        frmMain.device.Address = tempAdd
+            ' The reply holds the level in two hex digits and then the mode: "00" is manual, "22"
+            ' automatic, and "11" leaves both radio buttons as they are.
+            If tempResp.Substring(0, 2) = "E%" Then
+                tempval = "&H" & tempResp.Substring(2, 2)
+                ' The parsed level must lie within 1 to 16, the track bar range.
+                TrackBarManualBrightnessLevel.Value = tempval
+                JojoStr = tempResp.Substring(4, 2)
+                Select Case JojoStr
+                    Case "00" : RadioButtonManual.Checked = True
+                    Case "11"
+                    Case "22" : RadioButtonAutomatic.Checked = True
+                End Select
+
+                tempResp = frmMain.device.readFromDevice(cmdStr2)
+                tempResp = tempResp.Substring(tempResp.IndexOf(Chr(2)) + 1, tempResp.IndexOf(Chr(3)) - tempResp.IndexOf(Chr(2)))
+
+                ' The reply holds the lower limit in hex at characters 3–4 and the upper limit at 6–7.
+                If tempResp.Substring(0, 3) = "E%L" Then
+                    tempval = "&H" & tempResp.Substring(3, 2)
+                    TrackBarAutoMinLevel.Value = tempval
+                    tempval = "&H" & tempResp.Substring(6, 2)
+                    TrackBarAutoMaxLevel.Value = tempval
+                End If
+
+            End If
+        Finally
+            frmMain.device.Address = tempAdd
+        End Try
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

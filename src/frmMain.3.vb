@@ -154,13 +154,24 @@ Partial Public Class frmMain
             textBox1.Text = animationFilesDescription
             For i As Int16 = 0 To textBox1.Lines.Length - 1
                 lineOfText = textBox1.Lines(i)
+                ' Blank lines are skipped, as in reloadAnimationFiles.
+                If lineOfText = "" Then Continue For
                 Try
                     ' A line such as "Anim12=Spin.cadf" skips its first four characters and gives
                     ' index 12 and description "Spin". A line without "=" or ".cadf", or with a
-                    ' non-numeric index, throws. So does a blank line. The Catch then stops
-                    ' parsing all later lines.
+                    ' non-numeric index, throws. The Catch then stops parsing all later lines.
                     Dim animationIndex As Int16 = lineOfText.Substring(4, lineOfText.IndexOf("=") - 4)
                     Dim animationDescription As String = lineOfText.Substring(lineOfText.IndexOf("=") + 1, lineOfText.IndexOf(".cadf") - lineOfText.IndexOf("=") - 1)
+                    ' A listed file that is missing on disk gets a placeholder, so the entries
+                    ' after it stay visible in the combo.
+                    If Not File.Exists(Application.StartupPath + "\Animations\Anim" & animationIndex & ".cadf") Then
+                        Dim emptyAnimFile As clsAnimationFile = New clsAnimationFile()
+                        emptyAnimFile.Description = animationDescription
+                        emptyAnimFile.ZoomFactor = PictureBoxAnimationPreview.Width
+                        emptyAnimFile.frameRate = 10
+                        animationFile(animationIndex - 1) = emptyAnimFile
+                        Continue For
+                    End If
                     Dim animFileInBytes As Byte() = My.Computer.FileSystem.ReadAllBytes(Application.StartupPath + "\Animations\Anim" & animationIndex & ".cadf")
                     Dim crc32 As New clsCRC32()
                     Dim crc As Integer = crc32.GetCrc32(animFileInBytes)
@@ -220,8 +231,7 @@ Partial Public Class frmMain
 
             textBox1.Text = animationFilesDescription
             For i As Int16 = 0 To textBox1.Lines.Length - 1
-                ' Blank lines are skipped here, whereas in loadAnimationFiles a blank line ends
-                ' parsing.
+                ' Blank lines are skipped here, as in loadAnimationFiles.
                 If textBox1.Lines(i) = "" Then
                     Continue For
                 End If
@@ -283,7 +293,7 @@ Partial Public Class frmMain
             textBox1.Text = animationFilesDescription
             For i As Int16 = 0 To textBox1.Lines.Length - 1
                 lineOfText = textBox1.Lines(i)
-                animationFile(i) = Nothing
+                animationFile_small(i) = Nothing
                 'dimiourgei to animation kai kanei ta apaitoumena settings
                 Try
                     ' The prefix here is nine characters. For example, "AnimSmall3=Arrow.madf"

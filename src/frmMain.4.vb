@@ -193,8 +193,8 @@ Partial Public Class frmMain
                     Select Case tabPagesMode.SelectedIndex
                         Case 0
                             ' Update mode replaces the selected row in place. With no row
-                            ' selected, SelectedIndices(0) throws, the outer catch takes it, and
-                            ' nothing is replaced or reloaded.
+                            ' selected, SelectedIndices(0) throws, the outer catch shows the error,
+                            ' and nothing is replaced or reloaded.
                             MMDLsOpen(ListViewScenarioOpen.SelectedIndices(0)) = s
                         Case 1
                             MMDLsClosed(ListViewScenarioClosed.SelectedIndices(0)) = s
@@ -218,6 +218,7 @@ Partial Public Class frmMain
             loadAnimationList(4)
             loadAnimationList(5)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub loadAnimationList(ByVal mode As Integer)
@@ -271,17 +272,16 @@ Partial Public Class frmMain
         TimerLoading.Stop()
         Application.DoEvents()
 
-        ' Adds each loaded animation name until it reaches an empty slot. Setting endLoading
-        ' forces iiLoader to 255, which marks loading as complete.
+        ' Adds each loaded animation name until it reaches an empty slot. Once endLoading is set,
+        ' iiLoader is forced to 255 after the last name, which marks loading as complete.
         While Not animationFile(iiLoader) Is Nothing
             ToolStripStatusLabel1.Text = "Φόρτωση Απικονίσεων"
             ComboBoxAnimationLibrary.Items.Add(animationFile(iiLoader).Description)
             iiLoader += 1
-            If endLoading = True Then
-                iiLoader = 255
-                Exit While
-            End If
         End While
+        If endLoading = True Then
+            iiLoader = 255
+        End If
 
         If iiLoader >= 255 Then
             ToolStripStatusLabel1.Text = "Φόρτωση Ολοκληρώθηκε"
@@ -303,9 +303,9 @@ Partial Public Class frmMain
             End If
             Dim f As clsFrame
             f = animationFileToPreview.FRAMES(iiPreviewer)
-            ' Frame times above 10 s are replaced with 105 ms. Timer.Interval rejects values below
-            ' 1.
-            If f.frameTime > 10000 Then f.frameTime = 105
+            ' Frame times above 10 s, and those below 1 ms that Timer.Interval rejects, are
+            ' replaced with 105 ms.
+            If f.frameTime > 10000 Or f.frameTime < 1 Then f.frameTime = 105
 
             TmrPreview.Interval = f.frameTime
             PictureBoxAnimationPreview.Image = f.frameImage
@@ -361,13 +361,14 @@ Partial Public Class frmMain
                 animationFileToPreview = animationFile(d.animIndex - 1)
             End If
             iiPreviewerScenarioCycleTime += 100
-            ' A duration of 0 means the item stays on screen indefinitely. This also writes the
-            ' new value into the stored item.
-            If d.duration = 0 Then d.duration = Integer.MaxValue
+            ' A duration of 0 means the item stays on screen indefinitely. The stored item keeps
+            ' its own value.
+            Dim previewDuration As Integer = d.duration
+            If previewDuration = 0 Then previewDuration = Integer.MaxValue
             ' CLng keeps the product in Long, because Integer.MaxValue * 1000 would overflow
             ' Integer. Each tick adds 100, so a 5-second item moves on once the count passes 5000,
             ' on the 51st tick.
-            If iiPreviewerScenarioCycleTime > CLng(d.duration) * 1000 Then
+            If iiPreviewerScenarioCycleTime > CLng(previewDuration) * 1000 Then
                 iiPreviewerScenario += 1
                 iiPreviewerScenarioCycleTime = 0
             End If

@@ -705,17 +705,16 @@ Partial Public Class frmMain
         Select Case txtboxLineSelected
             Case 1
                 Try
-                    ' With no text selected, SelectedText is empty and String.Replace throws
-                    ' ArgumentException on an empty search string, so the catch inserts the
-                    ' placeholder at the caret instead. Replace swaps every occurrence of the
-                    ' selected text: selecting the first "12" in "12 12" gives "#TIME# #TIME#".
-                    TextBoxLine1.Text = TextBoxLine1.Text.Replace(TextBoxLine1.SelectedText, "#TIME#")
+                    ' The placeholder replaces the selected text alone, so selecting the first
+                    ' "12" in "12 12" gives "#TIME# 12". With no text selected it goes in at the
+                    ' caret.
+                    TextBoxLine1.SelectedText = "#TIME#"
                 Catch ex As Exception
                     TextBoxLine1.Text = TextBoxLine1.Text.Insert(TextBoxLine1.SelectionStart, "#TIME#")
                 End Try
             Case 2
                 Try
-                    TextBoxLine2.Text = TextBoxLine2.Text.Replace(TextBoxLine2.SelectedText, "#TIME#")
+                    TextBoxLine2.SelectedText = "#TIME#"
                 Catch ex As Exception
                     TextBoxLine2.Text = TextBoxLine2.Text.Insert(TextBoxLine2.SelectionStart, "#TIME#")
                 End Try

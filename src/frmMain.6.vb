@@ -14,10 +14,9 @@ Partial Public Class frmMain
             Case 1
                 'If the line is 1 i try to detect if there is a selection.
                 Try
-                    ' String.Replace throws on an empty SelectedText, so with no selection the
-                    ' catch inserts at the caret. With a selection, every occurrence of that text
-                    ' in the line is replaced, not only the selected one.
-                    TextBoxLine1.Text = TextBoxLine1.Text.Replace(TextBoxLine1.SelectedText, "#DATE#")
+                    ' Only the selected text is replaced; with no selection the placeholder goes
+                    ' in at the caret.
+                    TextBoxLine1.SelectedText = "#DATE#"
                     'If there is no seletion i just add the DATE parameter.
                 Catch ex As Exception
                     TextBoxLine1.Text = TextBoxLine1.Text.Insert(TextBoxLine1.SelectionStart, "#DATE#")
@@ -27,7 +26,7 @@ Partial Public Class frmMain
             Case 2
                 'the same here for line 2.
                 Try
-                    TextBoxLine2.Text = TextBoxLine2.Text.Replace(TextBoxLine2.SelectedText, "#DATE#")
+                    TextBoxLine2.SelectedText = "#DATE#"
                 Catch ex As Exception
                     TextBoxLine2.Text = TextBoxLine2.Text.Insert(TextBoxLine2.SelectionStart, "#DATE#")
                 End Try
@@ -39,14 +38,14 @@ Partial Public Class frmMain
             Case 1
                 'If line 1 is selected the same way as with the #DATE# param is done here too.
                 Try
-                    TextBoxLine1.Text = TextBoxLine1.Text.Replace(TextBoxLine1.SelectedText, "#TEMP#")
+                    TextBoxLine1.SelectedText = "#TEMP#"
                 Catch ex As Exception
                     TextBoxLine1.Text = TextBoxLine1.Text.Insert(TextBoxLine1.SelectionStart, "#TEMP#")
                 End Try
             Case 2
                 'Adding the #TEMP# parameter when line 2 is selected.
                 Try
-                TextBoxLine2.Text = TextBoxLine2.Text.Replace(TextBoxLine2.SelectedText, "#TEMP#")
+                TextBoxLine2.SelectedText = "#TEMP#"
                 Catch ex As Exception
                     TextBoxLine2.Text = TextBoxLine2.Text.Insert(TextBoxLine2.SelectionStart, "#TEMP#")
                 End Try
@@ -224,8 +223,8 @@ Partial Public Class frmMain
 
                 If ofdFirmwareFile.SafeFileName.IndexOf(".cadf") > 0 Then
                     ' The extension may appear anywhere in the file name after its first
-                    ' character. A name matching neither extension leaves sectionName empty, so no
-                    ' slot is picked.
+                    ' character. A name matching neither extension is refused through the error
+                    ' message below.
                     fileListFileName = "Animations.ini"
                     sectionName = "Anim"
                     firmwareFileExtension = ".cadf"
@@ -236,7 +235,7 @@ Partial Public Class frmMain
                     firmwareFileExtension = ".madf"
                     bandColor = True
                 Else
-
+                    Throw New Exception("Not an animation file")
                 End If
 
                 'Find the first empty spot in the animation files names library (either small or big).
@@ -350,7 +349,7 @@ Partial Public Class frmMain
         iiPreviewerScenario = 0
         iiPreviewerScenarioCycleTime = 0
         TimerPreviewScenario.Enabled = CheckBoxPreviewScenarioOnDuty.Checked
-        TmrPreview.Enabled = CheckBoxPreviewScenarioOpen.Checked
+        TmrPreview.Enabled = CheckBoxPreviewScenarioOnDuty.Checked
         PictureBoxAnimationPreview.Image = Nothing
         animationFileToPreview = Nothing
     End Sub
@@ -364,7 +363,7 @@ Partial Public Class frmMain
         iiPreviewerScenario = 0
         iiPreviewerScenarioCycleTime = 0
         TimerPreviewScenario.Enabled = CheckBoxPreviewScenarioClosed.Checked
-        TmrPreview.Enabled = CheckBoxPreviewScenarioOpen.Checked
+        TmrPreview.Enabled = CheckBoxPreviewScenarioClosed.Checked
         PictureBoxAnimationPreview.Image = Nothing
         animationFileToPreview = Nothing
     End Sub
@@ -378,7 +377,7 @@ Partial Public Class frmMain
         iiPreviewerScenario = 0
         iiPreviewerScenarioCycleTime = 0
         TimerPreviewScenario.Enabled = CheckBoxPreviewScenario4.Checked
-        TmrPreview.Enabled = CheckBoxPreviewScenarioOpen.Checked
+        TmrPreview.Enabled = CheckBoxPreviewScenario4.Checked
         PictureBoxAnimationPreview.Image = Nothing
         animationFileToPreview = Nothing
         ComboBoxAnimationLibrary_SelectedIndexChanged(sender, e)
@@ -394,7 +393,7 @@ Partial Public Class frmMain
         iiPreviewerScenario = 0
         iiPreviewerScenarioCycleTime = 0
         TimerPreviewScenario.Enabled = CheckBoxPreviewScenario5.Checked
-        TmrPreview.Enabled = CheckBoxPreviewScenarioOpen.Checked
+        TmrPreview.Enabled = CheckBoxPreviewScenario5.Checked
         PictureBoxAnimationPreview.Image = Nothing
         animationFileToPreview = Nothing
         ComboBoxAnimationLibrary_SelectedIndexChanged(sender, e)

@@ -166,9 +166,9 @@ Partial Public Class frmMain
         For i As Int16 = 0 To device.No - 1
             device.Address = (convHex(Hex(CInt("&H" & socket) + i), 2))
             If i = 0 Then
-                If device.connectDevice(True, False) = False Then Exit Sub
+                If device.connectDevice(True, False) = False Then device.Address = socket : Exit Sub
             Else
-                If device.connectDevice(False, False) = False Then Exit Sub
+                If device.connectDevice(False, False) = False Then device.Address = socket : Exit Sub
             End If
             device.Address = socket
         Next
@@ -553,10 +553,12 @@ Partial Public Class frmMain
         Dim tempString5 As String
         Dim tempIndex As Integer
         Do
-
+            ' A list emptied of its last placeholder is written back empty.
+            If tempList.Count = 0 Then Exit Do
             tempCount = tempList.Count - 1
             tempString5 = CStr(tempList.Item(tempCount))
             If tempString5.IndexOf("FileInMemoryDoesNotExist") > 0 Then tempList.RemoveAt(tempCount)
+            If tempList.Count = 0 Then Exit Do
             tempIndex = tempList.Item(tempList.Count - 1).IndexOf("FileInMemoryDoesNotExist")
         Loop While tempList.Item(tempList.Count - 1).IndexOf("FileInMemoryDoesNotExist") > 0
         Dim fileListWriter As New StreamWriter(Application.StartupPath & "\Animations\" & fileString, False, System.Text.Encoding.Default)

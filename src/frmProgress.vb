@@ -335,6 +335,8 @@ Partial Public Class frmProgress
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
                 MsgBox(ex.Message)
+                ButtonUploadScenario = False
+                Exit Function
             End Try
             '-------------------> close Communication
             Try

@@ -130,6 +130,8 @@ errH:
                 ComboBoxSelectDevice.Enabled = False
                 TimerSignalStrength.Start()
             Else
+                frmMain.device.Address = currentAddress
+                frmMain.device.connectDevice(True, False)
             End If
 
         Catch ex As Exception

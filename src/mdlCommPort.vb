@@ -21,12 +21,11 @@ Module mdlCommPort
 
 
     ''' <summary>
-    ''' Drains every byte waiting on the port into tmpSTR. The timer is stopped while draining so
-    ''' Elapsed cannot run again mid-read, and restarted afterwards. Any exception leaves the timer
-    ''' disabled for good.
+    ''' Drains every byte waiting on the port onto tmpSTR, which userCommand empties before each
+    ''' command. The timer is stopped while draining so Elapsed cannot run again mid-read, and
+    ''' restarted afterwards. Any exception leaves the timer disabled for good.
     ''' </summary>
     Private Sub TimerReadCommPort_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles TimerReadCommPort.Elapsed
-        tmpSTR = ""
         Try
             TimerReadCommPort.Stop()
             Do While m_CommPort.Read(1) <> -1
@@ -52,7 +51,7 @@ Module mdlCommPort
         Catch ex As Exception
             'Close the comm port
             m_CommPort.Close()
-            Return False
+            Return ""
         End Try
     End Function
     Public Function IsPortAvailable(ByVal ComPort As Integer) As Boolean 'Check if the ModemPort can be opn properly
@@ -80,7 +79,8 @@ Module mdlCommPort
         Dim BaudRate As Integer
         tmpSTR = New String(CType("", Char()))
         ' Assigning a new instance to the WithEvents field rebinds the Handles clause, so Elapsed
-        ' still fires every 100 ms.
+        ' still fires every 100 ms. The previous timer is released first.
+        TimerReadCommPort.Dispose()
         TimerReadCommPort = New Timers.Timer()
         TimerReadCommPort.Interval = 100
 

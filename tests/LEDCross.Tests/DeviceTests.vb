@@ -8,7 +8,7 @@ Imports LEDCross
 <Collection("Forms")>
 Public Class DeviceTests
 
-    Private Shared ReadOnly Library As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Animations")
+    Friend Shared ReadOnly Library As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Animations")
 
     Private Shared Sub AddText(ByVal m As frmMain, ByVal line1 As String, ByVal template As Integer)
         m.ComboBoxAnimationLibrary.SelectedIndex = 0
@@ -50,7 +50,7 @@ Public Class DeviceTests
     End Sub
 
     ''' <summary>Runs a job that changes the animation library, then puts the library back as shipped.</summary>
-    Private Shared Sub KeepingLibrary(ByVal m As frmMain, ByVal job As Action)
+    Friend Shared Sub KeepingLibrary(ByVal m As frmMain, ByVal job As Action)
         Dim saved = Directory.GetFiles(Library).ToDictionary(Function(f) f, Function(f) IO.File.ReadAllBytes(f))
         Try
             job()
@@ -61,6 +61,7 @@ Public Class DeviceTests
             For Each kv In saved
                 IO.File.WriteAllBytes(kv.Key, kv.Value)
             Next
+            m = Main()
             Run(Sub() m.refreshLists())
         End Try
     End Sub
@@ -120,6 +121,12 @@ Public Class DeviceTests
                 Assert.Equal(1, CType(m.MMDLsOpen(1), clsSelectedAnim).animIndex)
                 Assert.Equal(2, m.ListViewScenarioOpen.Items.Count)
             End Sub)
+
+        ' A line lost while the scenario is being stored is reported as a failure.
+        Dim lost = Threading.Tasks.Task.Run(Function() Upload(m, 0))
+        Until(Function() Received().Contains("01 SSC016"))
+        Run(Sub() frmMain.device.justCloseCommunication())
+        Assert.StartsWith("ΣΦΑΛΜΑ", lost.Result)
     End Sub
 
     <Fact>
@@ -193,6 +200,18 @@ Public Class DeviceTests
         Assert.Contains("01 E%01,22", log)
         Assert.Contains("01 E%L03,0C", log)
         Assert.Contains("01 ES3", log)
+
+        ' Reading a unit that does not answer leaves the sign's own address in place.
+        OnDialog(Of frmBrightness)(Sub(f)
+                                       f.ComboBoxSelectDevice.Text = "2"
+                                       Try
+                                           f.btnRefresh.PerformClick()
+                                       Catch ex As Exception
+                                       End Try
+                                       f.btnClose.PerformClick()
+                                   End Sub)
+        Run(Sub() m.SetToolStripMenuItem.PerformClick())
+        Assert.Equal("01", Run(Function() frmMain.device.Address))
     End Sub
 
     <Fact>
@@ -206,6 +225,10 @@ Public Class DeviceTests
     Public Sub AddAnimationFiles()
         Dim m = Connected()
         KeepingLibrary(m, Sub()
+                              ' A file of neither kind is refused before anything is sent or copied.
+                              AddLibraryFile(m, "Anim1.cadf", "Wave.txt")
+                              Assert.Equal({"Σφάλμα στην εισαγωγή νέου κινούμενου γραφικού στη βιβλιοθήκη!"}, TakeMessages())
+                              Assert.False(IO.File.Exists(Path.Combine(Library, "0")))
                               AddLibraryFile(m, "Anim1.cadf", "Wave.cadf")
                               AddLibraryFile(m, "AnimSmall1.madf", "Dots.madf")
                               Dim log = Received()
@@ -250,6 +273,16 @@ Public Class DeviceTests
                               Assert.Contains("00 SEflash:\G\2.adf", Received())
                               Assert.Contains("Anim2=FileInMemoryDoesNotExist.cadf", IO.File.ReadAllLines(Path.Combine(Library, "Animations.ini")))
                               Assert.False(IO.File.Exists(Path.Combine(Library, "Anim2.cadf")))
+
+                              ' Removing every animation leaves an empty library.
+                              Run(Sub()
+                                      For Each index In {3, 1}
+                                          m.ComboBoxAnimationLibrary.SelectedIndex = index
+                                          m.RemoveAnimationFileToolStripMenuItem.PerformClick()
+                                      Next
+                                      Assert.Equal({"Κείμενο"}, m.ComboBoxAnimationLibrary.Items.Cast(Of String).ToArray())
+                                  End Sub)
+                              Assert.Empty(IO.File.ReadAllText(Path.Combine(Library, "Animations.ini")).Trim())
                           End Sub)
     End Sub
 
@@ -293,6 +326,16 @@ Public Class DeviceTests
         Run(Sub() dialog.btnClose.PerformClick())
         closed.Wait()
         Assert.Contains("01 E50000,0000", Received())
+
+        ' Testing a unit that does not answer puts the sign's own address back and logs in again.
+        OnDialog(Of frmSignalStrength)(Sub(f)
+                                           f.ComboBoxSelectDevice.Text = "2"
+                                           f.btnStartTesting.PerformClick()
+                                           f.btnClose.PerformClick()
+                                       End Sub)
+        Run(Sub() m.CheckSignalStrengthToolStripMenuItem.PerformClick())
+        Assert.Equal("01", Run(Function() frmMain.device.Address))
+        Assert.True(Run(Function() frmMain.device.DevConnected))
     End Sub
 
     <Fact>

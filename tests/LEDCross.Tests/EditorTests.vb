@@ -181,6 +181,8 @@ Public Class EditorTests
 
                 AddAnimation(m)
                 AddText(m, "B", 1)
+                ' A duration of 0 holds the entry on screen; the preview does not change it.
+                CType(m.MMDLsOpen(1), clsSelectedAnim).duration = 0
                 m.CheckBoxPreviewScenarioOpen.Checked = True
             End Sub)
         Wait(400)
@@ -189,7 +191,49 @@ Public Class EditorTests
         Wait(1500)
         Dim second = Run(Function() m.animationFileToPreview)
         Assert.Equal(New Size(16, 16), second.framesSize)
-        Run(Sub() m.CheckBoxPreviewScenarioOpen.Checked = False)
+        Run(Sub()
+                m.CheckBoxPreviewScenarioOpen.Checked = False
+                Assert.Equal(0, CType(m.MMDLsOpen(1), clsSelectedAnim).duration)
+                ' Every scenario's box starts the frame timer of its own preview.
+                For Each box In {m.CheckBoxPreviewScenarioClosed, m.CheckBoxPreviewScenarioOnDuty, m.CheckBoxPreviewScenario4, m.CheckBoxPreviewScenario5}
+                    box.Checked = True
+                    Assert.True(m.TmrPreview.Enabled, box.Name)
+                    box.Checked = False
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StartListsEveryLibraryAnimationAndPlaysEachFrame()
+        ' A two-frame cross animation whose frames carry no frame time, listed after a blank line
+        ' and a file that is missing.
+        Dim library = DeviceTests.Library
+        Dim shipped = IO.File.ReadAllBytes(IO.Path.Combine(library, "Anim1.cadf"))
+        Dim two(32 + 2 * 1280 - 1) As Byte
+        Array.Copy(shipped, two, 8)
+        two(6) = 2
+        For f = 0 To 1
+            BitConverter.GetBytes(32 + f * 1280).CopyTo(two, 8 + f * 8)
+            two(12 + f * 8) = 2
+        Next
+        Dim m = Main()
+        DeviceTests.KeepingLibrary(m, Sub()
+                                          IO.File.WriteAllBytes(IO.Path.Combine(library, "Anim3.cadf"), two)
+                                          IO.File.WriteAllLines(IO.Path.Combine(library, "Animations.ini"), {"Anim1=Blank.cadf", "", "Anim2=Lost.cadf", "Anim3=Two.cadf"})
+                                          m = Restart()
+                                          TakeMessages()
+                                          Run(Sub()
+                                                  Assert.Equal({"Κείμενο", "Blank", "Lost", "Two"}, m.ComboBoxAnimationLibrary.Items.Cast(Of String).ToArray())
+                                                  m.CheckBoxPreviewEffect.Checked = True
+                                                  m.ComboBoxAnimationLibrary.SelectedIndex = 3
+                                                  Assert.Equal({0, 1}, m.animationFileToPreview.FRAMES.Cast(Of clsFrame).Select(Function(f) f.frameIndex).ToArray())
+                                              End Sub)
+                                          Wait(500)
+                                          Run(Sub()
+                                                  Assert.True(m.TmrPreview.Enabled)
+                                                  m.CheckBoxPreviewEffect.Checked = False
+                                              End Sub)
+                                      End Sub)
     End Sub
 
     <Fact>
