@@ -658,12 +658,13 @@ Partial Public Class frmMain
             myFileStream = File.OpenRead(path & "\" & fileName & ".tmp")
             toSerialize = CType(serializer.Deserialize(myFileStream), clsToSerialize)
         Catch ex As Exception
-            myFileStream.Close()
+            ' No stream is open yet when the first file is missing at start.
+            If myFileStream IsNot Nothing Then myFileStream.Close()
             Try
                 myFileStream = File.OpenRead(path & "\" & fileName & "1.tmp")
                 toSerialize = CType(serializer.Deserialize(myFileStream), clsToSerialize)
             Catch ex1 As Exception
-                myFileStream.Close()
+                If myFileStream IsNot Nothing Then myFileStream.Close()
                 MsgBox(ex.Message)
                 Exit Sub
             End Try

@@ -254,7 +254,12 @@ Public Class EditorTests
                 Assert.Equal({"Blank"}, Rows(m.ListViewScenario5))
                 Assert.Equal("Εφημερία", m.TabPage5.Text)
                 Assert.Equal("Εφημερία", m.ToolStripMenuItemScenario5.Text)
+                m.Close()
             End Sub)
+        ' Without loader.tmp the scenarios come back from its copy, loader1.tmp.
+        IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "loader.tmp"))
+        m = Main()
+        Run(Sub() Assert.Equal("OPEN", CType(m.MMDLsOpen(0), clsSelectedAnim).line1Data))
     End Sub
 
     <Fact>
