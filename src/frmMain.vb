@@ -21,6 +21,8 @@ Partial Public Class frmMain
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
+#Region "Designer properties"
+
     ''' <summary>
     ''' WithEvents lets handlers declared with Handles clauses attach to these controls
     ''' automatically. Assigning another control to one of these fields moves those handlers to the
@@ -89,6 +91,8 @@ Partial Public Class frmMain
     Friend WithEvents ToolStripMenuItemScenario5 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemSyncScenario As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblLogoClick As System.Windows.Forms.Label
+
+#End Region
 
     ''' <summary>
     ''' These are Public, unlike the Dim fields around them, so code outside this form can set or
