@@ -9,13 +9,13 @@ Partial Public Class frmProgress
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Stop()
-        Dim tmpStpCnt As Int16
+        Dim secondsLeft As Int16
         Select Case commType
             Case 1
-                tmpStpCnt = 5
+                secondsLeft = 5
                 If ButtonUploadScenario() Then
-                    While tmpStpCnt > 0
-                        lblProgress.Text = "Αποστολη Ολοκληρώθηκε... Κλείσιμο(" + tmpStpCnt.ToString + ")"
+                    While secondsLeft > 0
+                        lblProgress.Text = "Αποστολη Ολοκληρώθηκε... Κλείσιμο(" + secondsLeft.ToString + ")"
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(200)
                         Application.DoEvents()
@@ -26,11 +26,11 @@ Partial Public Class frmProgress
                         System.Threading.Thread.Sleep(200)
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(200)
-                        tmpStpCnt -= 1
+                        secondsLeft -= 1
                     End While
                 Else
-                    While tmpStpCnt > 0
-                        lblProgress.Text = "ΣΦΑΛΜΑ κατα την Αποστολή... Κλείσιμο(" + tmpStpCnt.ToString + ")"
+                    While secondsLeft > 0
+                        lblProgress.Text = "ΣΦΑΛΜΑ κατα την Αποστολή... Κλείσιμο(" + secondsLeft.ToString + ")"
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(200)
                         Application.DoEvents()
@@ -41,7 +41,7 @@ Partial Public Class frmProgress
                         System.Threading.Thread.Sleep(200)
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(200)
-                        tmpStpCnt -= 1
+                        secondsLeft -= 1
                     End While
                 End If
             Case 2
@@ -52,94 +52,94 @@ Partial Public Class frmProgress
     Function ButtonUploadScenario() As Boolean
         Timer1.Stop()
         Me.Cursor = Cursors.WaitCursor
-        Dim cmdBR As String = New String("")
+        Dim cmdBR As String = ""
         Dim tempAddress As String = frmMain.device.Address
         Dim multiNumber As String = convHex(Hex(CInt("&H" + scenarioTypeFlag.ToString)), 2)
         Dim progressText As String = lblProgress.Text
-        Dim i As Int16 = 0, j As String, K As String, cmdRA As String, ack As String, cmdGF As String, cmdWF As String
+        Dim i As Int16 = 0, scenarioMMDL As String, cmdGS As String, cmdRA As String, ack As String, cmdGF As String, cmdWF As String
         Dim X As Integer
-        Dim tmpcmdGP As String, checkSymbolNumber As String, cmdRV As String
+        Dim activeScenarioMMDL As String, currentFrame As String, cmdRV As String
         Dim packetArrivalID As Int16
         'When an MMDL is sending to device is chain by two ids. The first to initialize the arrival
         'and second to send.
         Dim cmdAC As String, packetsToSend As String, mmdlLength As Integer
         Dim packet As clsPacket
-        Dim scrB As String, tmpCnt As Integer, hyst As String
+        Dim cmdCheckLink As String, lastEntry As Integer, linkReply As String
         'The new string is created by replacing specific characters that are not recognised by the
         'device with new symbols. For more info look in the localizeData function.
-        Dim tmpCnt2 As Int16
-        Dim toBeRemovedAddressValue As Int16 = CInt(frmMain.device.No - 1)
-        For i = 0 To toBeRemovedAddressValue
+        Dim retries As Int16
+        Dim lastUnit As Int16 = frmMain.device.No - 1
+        For i = 0 To lastUnit
             lblProgress.Text = "(" + (i + 1).ToString + "/" + frmMain.device.No.ToString + ") " + progressText
             frmMain.device.Address = convHex(Hex(CInt("&H" + tempAddress) + i), 2)
             '-------------------> Initialize some frames strings
             'Send a message to upload scenario from the mobile device
-            cmdWF = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SSC" + multiNumber + "6" + ChrW(4))
+            cmdWF = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SSC" + multiNumber + "6" + ChrW(4)
             'Its response is the reverse message that sends the scenario to the mobile device
-            cmdGF = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SSC" + multiNumber + "7" + ChrW(4))
+            cmdGF = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SSC" + multiNumber + "7" + ChrW(4)
             'When the previous messages finishes sends the response
-            K = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "GSC" + multiNumber + ChrW(4))
+            cmdGS = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "GSC" + multiNumber + ChrW(4)
             'Deletes all older revisions
-            cmdAC = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SAC5" + "9" + ChrW(4))
+            cmdAC = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SAC5" + "9" + ChrW(4)
             '------------------->MMDLs
             'At this point, the array which hold the MMDLs sorted, are being converted to
             'a string representing the mobile device code for sending purposes.
-            j = ""
-            tmpCnt = MMDLs_All.Count - 1
-            For X = 0 To tmpCnt
+            scenarioMMDL = ""
+            lastEntry = MMDLs_All.Count - 1
+            For X = 0 To lastEntry
                 Application.DoEvents()
-                j &= MMDLs_All.Item(X).buildMMDL
+                scenarioMMDL &= MMDLs_All.Item(X).buildMMDL
                 If X <> MMDLs_All.Count - 1 Then
-                    j += "[np]"
+                    scenarioMMDL += "[np]"
                 End If
             Next X
             'If the program is called by the FenlaVio Interface then some additional parameters
             'should be embedded to the scenario code before sending it to the device.
             'Also, always some testing must be done to ensure that the only elements that are going to
             'be send are supported by the mobile device.
-            tmpcmdGP = ""
+            activeScenarioMMDL = ""
             Select Case "48_G"
                 Case "36_BG"
-                    tmpcmdGP = "XC" + multiNumber + "0000"
+                    activeScenarioMMDL = "XC" + multiNumber + "0000"
                 Case "48_G"
-                    tmpcmdGP = "XC" + multiNumber + "0000"
+                    activeScenarioMMDL = "XC" + multiNumber + "0000"
                 Case "48_G_Advance"
-                    tmpcmdGP = "XC" + multiNumber + "0000"
+                    activeScenarioMMDL = "XC" + multiNumber + "0000"
                     If frmMain.AdvancePharmacyFlag Then
-                        j = "[pt40o0][xy,1,1,160,16][jp2][jl2][a33]" + "[np]" + j
+                        scenarioMMDL = "[pt40o0][xy,1,1,160,16][jp2][jl2][a33]" + "[np]" + scenarioMMDL
                     End If
                 Case "36_G"
-                    tmpcmdGP = "XC" + multiNumber + "0000"
+                    activeScenarioMMDL = "XC" + multiNumber + "0000"
                 Case "48_G_Dravotra"
-                    tmpcmdGP = "XC04000" + "8" + "XC" + multiNumber + "003D"
+                    activeScenarioMMDL = "XC04000" + "8" + "XC" + multiNumber + "003D"
                 Case "48_G_BelteFen"
-                    tmpcmdGP = "XC05000" + "9" + "XC" + multiNumber + "003D"
+                    activeScenarioMMDL = "XC05000" + "9" + "XC" + multiNumber + "003D"
             End Select
-            If tmpCnt < 0 Then
-                j = " "
+            If lastEntry < 0 Then
+                scenarioMMDL = " "
             End If
-            cmdRV = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SP" + ChrW(4))
-            cmdRA = New String(ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "GP" + ChrW(4))
+            cmdRV = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "SP" + ChrW(4)
+            cmdRA = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "GP" + ChrW(4)
             packet = New clsPacket
             Application.DoEvents()
             '----------------------> Prepare string
             mmdlLength = 0
             'Since string is going to be parsed by the minidriver have to be free from the following
             'code chars (Speacial tabs and for more info look in Minidriver)
-            j = shrinkMulti(j, "[jp")
-            j = shrinkMulti(j, "[jl")
-            j = shrinkMulti(j, "[fo")
-            j = shrinkMulti(j, "[cf")
-            j = localizeData(j)
-            mmdlLength = j.Length
+            scenarioMMDL = shrinkMulti(scenarioMMDL, "[jp")
+            scenarioMMDL = shrinkMulti(scenarioMMDL, "[jl")
+            scenarioMMDL = shrinkMulti(scenarioMMDL, "[fo")
+            scenarioMMDL = shrinkMulti(scenarioMMDL, "[cf")
+            scenarioMMDL = localizeData(scenarioMMDL)
+            mmdlLength = scenarioMMDL.Length
             'Every Instruction of the MMDL must be enclosed in a frame. In order to make it easier to
             'parse and recover damage frames on device, the MMDL is sending so every frame is sent as
             'a separate message
-            packetsToSend = packet.FrameCreationW(CInt("&H" + frmMain.device.Address), CChar(calcTypecd(frmMain.device.DeviceType)), j, CInt("&H" + multiNumber), "T"c, "C"c, "")
+            packetsToSend = packet.FrameCreationW(CInt("&H" + frmMain.device.Address), CChar(calcTypecd(frmMain.device.DeviceType)), scenarioMMDL, CInt("&H" + multiNumber), "T"c, "C"c, "")
             packetArrivalID = 2
             'the value 2 represents the first arrival id, but due to sending the first
             'MMDL and there is no valid id to be sent the arrival will be use
-            tmpCnt2 = 10
+            retries = 10
             'An MMDL must be restricted in a specific length...
             If mmdlLength > 4096 Then
                 MsgBox("Υπάρχουν πολλά μήνύματα στη λίστα. Αφαιρέστε μερικά για να μπορέσουν να αποθηκευθούν στην συσκευή.")
@@ -157,11 +157,11 @@ Partial Public Class frmProgress
                             Exit Function
                         End If
                     Else
-                        scrB = "" + ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "F%" + ChrW(4)
+                        cmdCheckLink = ChrW(1) + "Z" + frmMain.device.Address + ChrW(2) + "F%" + ChrW(4)
                         Try
-                            hyst = frmMain.device.readFromDevice(scrB)
-                            hyst = hyst.Substring(hyst.IndexOf(ChrW(2)) + 1, hyst.IndexOf(ChrW(3)) - hyst.IndexOf(ChrW(2)))
-                            If (hyst.Substring(0, 2) <> "E%") Then
+                            linkReply = frmMain.device.readFromDevice(cmdCheckLink)
+                            linkReply = linkReply.Substring(linkReply.IndexOf(ChrW(2)) + 1, linkReply.IndexOf(ChrW(3)) - linkReply.IndexOf(ChrW(2)))
+                            If (linkReply.Substring(0, 2) <> "E%") Then
                                 frmMain.device.justCloseCommunication()
                                 Continue While
                             End If
@@ -189,20 +189,20 @@ Partial Public Class frmProgress
             Try
                 Select Case "48_G"
                     Case "36_BG"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,12,12][sh2,13,1,24,12][sh2,25,1,36,12][sh2,37,1,48,12][sh2,49,1,60,12][sh2,61,1,72,12][sh2,73,1,84,12][sh2,85,1,96,12][sh2,97,1,108,12][sh2,109,1,120,12]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,12,12][sh2,13,1,24,12][sh2,25,1,36,12][sh2,37,1,48,12][sh2,49,1,60,12][sh2,61,1,72,12][sh2,73,1,84,12][sh2,85,1,96,12][sh2,97,1,108,12][sh2,109,1,120,12]", 89, False)
                     Case "48_G"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
                     Case "48_G_Advance"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
 
                     Case "36_G"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,12,12][sh2,13,1,24,12][sh2,25,1,36,12][sh2,37,1,48,12][sh2,49,1,60,12][sh2,61,1,72,12][sh2,73,1,84,12][sh2,85,1,96,12][sh2,97,1,108,12][sh2,109,1,120,12]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,12,12][sh2,13,1,24,12][sh2,25,1,36,12][sh2,37,1,48,12][sh2,49,1,60,12][sh2,61,1,72,12][sh2,73,1,84,12][sh2,85,1,96,12][sh2,97,1,108,12][sh2,109,1,120,12]", 89, False)
                     Case "48_G_Dravotra"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
                     Case "48_G_BelteFen"
-                        UploadScenarioMMDLtoDDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
+                        UploadScenarioMMDLtoDevice("[pt10o5][jp3][jl3][cf255][sh2,1,1,16,16][sh2,17,1,32,16][sh2,33,1,48,16][sh2,49,1,64,16][sh2,65,1,80,16][sh2,81,1,96,16][sh2,97,1,112,16][sh2,113,1,128,16][sh2,129,1,144,16][sh2,145,1,160,16]", 89, False)
                 End Select
-                UploadScenarioMMDLtoDDevice(tmpcmdGP, 90, False)
+                UploadScenarioMMDLtoDevice(activeScenarioMMDL, 90, False)
             Catch ex As Exception
             End Try
             frmMain.device.writeToDevice(cmdAC)
@@ -222,7 +222,7 @@ Partial Public Class frmProgress
                     Application.DoEvents()
                     'Sends the request
                     Try
-                        ack = frmMain.device.readFromDevice(K)
+                        ack = frmMain.device.readFromDevice(cmdGS)
                     Catch ex As Exception
                         ack = ""
                     End Try
@@ -233,7 +233,7 @@ Partial Public Class frmProgress
                     If ack.IndexOf("SSC" + multiNumber + "2") > 0 Then
                         Exit While
                     Else
-                        If tmpCnt2 = 0 Then
+                        If retries = 0 Then
                             Application.DoEvents()
                             frmMain.device.disconnectDevice(True)
                             ButtonUploadScenario = False
@@ -241,10 +241,10 @@ Partial Public Class frmProgress
                         End If
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(50)
-                        tmpCnt2 -= 1
+                        retries -= 1
                     End If
                 End While
-                tmpCnt2 = 10
+                retries = 10
 
                 ack = ""
                 Application.DoEvents()
@@ -258,11 +258,10 @@ Partial Public Class frmProgress
                 'is following the previous value.
                 While packetsToSend.Length > 0
                     Application.DoEvents()
-                    checkSymbolNumber = New String("")
-                    checkSymbolNumber = packetsToSend.Substring(0, packetsToSend.IndexOf(ChrW(4)) + 1)
+                    currentFrame = packetsToSend.Substring(0, packetsToSend.IndexOf(ChrW(4)) + 1)
                     While 1
                         Try
-                            ack = frmMain.device.readFromDevice(checkSymbolNumber + cmdRA)
+                            ack = frmMain.device.readFromDevice(currentFrame + cmdRA)
                         Catch ex As Exception
                             ack = ""
                         End Try
@@ -273,18 +272,18 @@ Partial Public Class frmProgress
                         If ack.IndexOf("SP" + frmMain.device.convHex(Hex(packetArrivalID), 4)) >= 0 Then
                             Application.DoEvents()
                             packetArrivalID += 2
-                            tmpCnt2 = 10
+                            retries = 10
                             Exit While
                         Else
                             Application.DoEvents()
                             packetArrivalID += 1
-                            If tmpCnt2 = 0 Then
+                            If retries = 0 Then
                                 frmMain.device.disconnectDevice(True)
                                 ButtonUploadScenario = False
                                 Exit Function
                             End If
                             Application.DoEvents()
-                            tmpCnt2 -= 1
+                            retries -= 1
                             System.Threading.Thread.Sleep(50)
                         End If
                     End While
@@ -294,7 +293,7 @@ Partial Public Class frmProgress
                 'Demands the verfication of the frames to be send. A validation is made then
                 'An Error code is return. For more info look on User Manual appendix Verification of the
                 'MMDL
-                tmpCnt2 = 10
+                retries = 10
                 ack = ""
                 Application.DoEvents()
                 frmMain.device.writeToDevice(cmdGF)
@@ -306,7 +305,7 @@ Partial Public Class frmProgress
 
                 While 1
                     Try
-                        ack = frmMain.device.readFromDevice(K)
+                        ack = frmMain.device.readFromDevice(cmdGS)
                     Catch ex As Exception
                         ack = ""
                     End Try
@@ -318,17 +317,17 @@ Partial Public Class frmProgress
                         Exit While
                     Else
                         If ack.IndexOf("SSC" + multiNumber + "3") > 0 Then
-                            tmpCnt2 = 10
+                            retries = 10
                             ack = ""
                         End If
-                        If tmpCnt2 = 0 Then
+                        If retries = 0 Then
                             Application.DoEvents()
                             ButtonUploadScenario = False
                             Exit Function
                         End If
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(50)
-                        tmpCnt2 -= 1
+                        retries -= 1
                     End If
                 End While
 
@@ -354,7 +353,7 @@ Partial Public Class frmProgress
         Application.DoEvents()
         tempAddress = frmMain.device.Address
 
-        For i = 0 To CInt(frmMain.device.No - 1)
+        For i = 0 To frmMain.device.No - 1
             frmMain.device.Address = convHex(Hex(CInt("&H" + tempAddress) + i), 2)
             If i = 0 Then
                 If frmMain.device.DevConnected = False Then
@@ -385,9 +384,9 @@ Partial Public Class frmProgress
         Application.DoEvents()
         Try
             tempAddress = frmMain.device.Address
-            For i = 0 To CInt(frmMain.device.No - 1)
+            For i = 0 To frmMain.device.No - 1
                 frmMain.device.Address = convHex(Hex(CInt("&H" + tempAddress) + i), 2)
-                If i = CInt(frmMain.device.No - 1) And frmMain.device.No > 1 Then
+                If i = frmMain.device.No - 1 And frmMain.device.No > 1 Then
                     If frmMain.device.DevConnected = False Then
                         frmMain.device.connectDevice(False, False)
                         If frmMain.device.DevConnected = False Then
@@ -413,28 +412,28 @@ Partial Public Class frmProgress
         ButtonUploadScenario = True
     End Function
 
-    Private Sub UploadScenarioMMDLtoDDevice(ByVal mmdl As String, ByVal msgNo As Integer, Optional ByVal ConnectDisconnect As Boolean = True)
+    Private Sub UploadScenarioMMDLtoDevice(ByVal mmdl As String, ByVal msgNo As Integer, Optional ByVal ConnectDisconnect As Boolean = True)
 
         Me.Cursor = Cursors.WaitCursor
         Dim packetToSend As String
         '**--Variables Declaration
         Dim packetResponse As String
-        Dim tradeMobileOwn As String
-        Dim yesNDed As String
-        Dim akumulator As Short
-        Dim multiAddress As String
-        Dim timeout As Short
+        Dim cmdGF As String
+        Dim cmdGS As String
+        Dim packetArrivalID As Short
+        Dim cmdWF As String
+        Dim retries As Short
         Dim packet As clsPacket
-        Dim issuecode As String
-        Dim tmpCode As String
+        Dim crcReply As String
+        Dim cmdGR As String
         Dim cmdAC As String
         Dim cmdRP As String
         Dim cmdRA As String
-        Dim phchange As String
-        multiAddress = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "6" + Chr(4))
-        tradeMobileOwn = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "7" + Chr(4))
-        yesNDed = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GSC" + frmMain.device.convHex(Hex(msgNo), 2) + Chr(4))
-        cmdAC = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SAC" + frmMain.device.convHex(Hex(msgNo), 2) + Chr(4))
+        Dim currentFrame As String
+        cmdWF = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "6" + Chr(4)
+        cmdGF = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "7" + Chr(4)
+        cmdGS = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GSC" + frmMain.device.convHex(Hex(msgNo), 2) + Chr(4)
+        cmdAC = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SAC" + frmMain.device.convHex(Hex(msgNo), 2) + Chr(4)
         '--Command that will be sent to device is wrapped in a addressing string encapsulated start and stop bytes.
         If ConnectDisconnect Then
             Application.DoEvents()
@@ -448,78 +447,78 @@ Partial Public Class frmProgress
         End If
 
         If msgNo = 89 Then
-            issuecode = ""
-            tmpCode = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GRflash:\M\" + "89" + ".msg" + Chr(4))
+            crcReply = ""
+            cmdGR = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GRflash:\M\" + "89" + ".msg" + Chr(4)
             Try
-                issuecode = frmMain.device.readFromDevice(tmpCode)
+                crcReply = frmMain.device.readFromDevice(cmdGR)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
 
             Select Case "48_G"
                 Case "36_BG"
-                    If issuecode.IndexOf("956C83AF") > -1 Then
+                    If crcReply.IndexOf("956C83AF") > -1 Then
                         GoTo SkipUpload
                     End If
                 Case "48_G"
-                    If issuecode.IndexOf("878433AC") > -1 Then
+                    If crcReply.IndexOf("878433AC") > -1 Then
                         GoTo SkipUpload
                     End If
                 Case "48_G_Advance"
-                    If issuecode.IndexOf("878433AC") > -1 Then
+                    If crcReply.IndexOf("878433AC") > -1 Then
                         GoTo SkipUpload
                     End If
                 Case "36_G"
-                    If issuecode.IndexOf("956C83AF") > -1 Then
+                    If crcReply.IndexOf("956C83AF") > -1 Then
                         GoTo SkipUpload
                     End If
                 Case "48_G_Dravotra"
-                    If issuecode.IndexOf("878433AC") > -1 Then
+                    If crcReply.IndexOf("878433AC") > -1 Then
                         GoTo SkipUpload
                     End If
                 Case "48_G_BelteFen"
-                    If issuecode.IndexOf("878433AC") > -1 Then
+                    If crcReply.IndexOf("878433AC") > -1 Then
                         GoTo SkipUpload
                     End If
             End Select
 
         ElseIf msgNo = 90 Then
-            issuecode = ""
-            tmpCode = New String(Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GRflash:\M\" + "90" + ".msg" + Chr(4))
+            crcReply = ""
+            cmdGR = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GRflash:\M\" + "90" + ".msg" + Chr(4)
             Try
-                issuecode = frmMain.device.readFromDevice(tmpCode)
+                crcReply = frmMain.device.readFromDevice(cmdGR)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
             Select Case scenarioTypeFlag
                 Case 1
-                    If issuecode.IndexOf("994AD13A") > -1 Then
+                    If crcReply.IndexOf("994AD13A") > -1 Then
                         GoTo RestoreCursor
                     End If
                 Case 2
-                    If issuecode.IndexOf("DE7D4405") > -1 Then
+                    If crcReply.IndexOf("DE7D4405") > -1 Then
                         GoTo RestoreCursor
                     End If
                 Case 3
-                    If issuecode.IndexOf("E7D33B6D") > -1 Then
+                    If crcReply.IndexOf("E7D33B6D") > -1 Then
                         GoTo RestoreCursor
                     End If
             End Select
 
         End If
 
-        cmdRP = New String("" + Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SP" + Chr(4))
-        cmdRA = New String("" + Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GP" + Chr(4))
+        cmdRP = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "SP" + Chr(4)
+        cmdRA = Chr(1) + "Z" + frmMain.device.Address + Chr(2) + "GP" + Chr(4)
         packet = New clsPacket
         Application.DoEvents()
         packetToSend = packet.FrameCreationW(CInt("&H" + frmMain.device.Address), CChar(calcTypecd(frmMain.device.DeviceType)), mmdl, msgNo, "T"c, "C"c, "")
 
-        akumulator = 2
-        timeout = 10
+        packetArrivalID = 2
+        retries = 10
         Try
             packetResponse = ""
             Application.DoEvents()
-            frmMain.device.writeToDevice(multiAddress)
+            frmMain.device.writeToDevice(cmdWF)
             System.Threading.Thread.Sleep(100)
             If My.Settings.RFCommunication = True Then
                 System.Threading.Thread.Sleep(600)
@@ -527,7 +526,7 @@ Partial Public Class frmProgress
             Application.DoEvents()
             While 1
                 Try
-                    packetResponse = frmMain.device.readFromDevice(yesNDed)
+                    packetResponse = frmMain.device.readFromDevice(cmdGS)
                 Catch ex As Exception
                     packetResponse = ""
                 End Try
@@ -536,9 +535,9 @@ Partial Public Class frmProgress
                     System.Threading.Thread.Sleep(600)
                 End If
                 If (packetResponse.IndexOf("SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "2") <= 0) Then
-                    If timeout <> 0 Then
+                    If retries <> 0 Then
                         Application.DoEvents()
-                        timeout -= 1
+                        retries -= 1
                         System.Threading.Thread.Sleep(50)
                     Else
                         Application.DoEvents()
@@ -548,21 +547,20 @@ Partial Public Class frmProgress
                     Exit While
                 End If
             End While
-            timeout = 10
+            retries = 10
             packetResponse = ""
             Application.DoEvents()
             frmMain.device.writeToDevice(cmdRP)
             Application.DoEvents()
             While (packetToSend.Length > 0)
                 Application.DoEvents()
-                phchange = New String("")
-                phchange = packetToSend.Substring(0, packetToSend.IndexOf(Chr(4)) + 1)
+                currentFrame = packetToSend.Substring(0, packetToSend.IndexOf(Chr(4)) + 1)
                 '@SSC00F\ -> 00 is the number of the receiving that means that
                 'the MMDL is going to be save in the device under the number X in the Welcone screen
                 '(MMDL Name, MMDL 1st arrival, MMDL 2nd arrival,...)
                 While 1
                     Try
-                        packetResponse = frmMain.device.readFromDevice(phchange + cmdRA)
+                        packetResponse = frmMain.device.readFromDevice(currentFrame + cmdRA)
                     Catch ex As Exception
                         packetResponse = ""
                     End Try
@@ -570,16 +568,16 @@ Partial Public Class frmProgress
                     If My.Settings.RFCommunication = True Then
                         System.Threading.Thread.Sleep(600)
                     End If
-                    If (packetResponse.IndexOf("SP" + frmMain.device.convHex(Hex(akumulator), 4)) >= 0) Then
+                    If (packetResponse.IndexOf("SP" + frmMain.device.convHex(Hex(packetArrivalID), 4)) >= 0) Then
                         '@SP
-                        akumulator += 2
-                        timeout = 10
+                        packetArrivalID += 2
+                        retries = 10
                         Exit While
                     Else
-                        akumulator += 1
-                        If timeout <> 0 Then
+                        packetArrivalID += 1
+                        If retries <> 0 Then
                             Application.DoEvents()
-                            timeout -= 1
+                            retries -= 1
                             System.Threading.Thread.Sleep(50)
                         Else
                             Application.DoEvents()
@@ -592,10 +590,10 @@ Partial Public Class frmProgress
             End While
             '--Send a request and demand the response of the mobile and until the final
             'value of the variable is recieving by the mobile device.
-            timeout = 10
+            retries = 10
             packetResponse = ""
             Application.DoEvents()
-            frmMain.device.writeToDevice(tradeMobileOwn)
+            frmMain.device.writeToDevice(cmdGF)
             System.Threading.Thread.Sleep(500)
             If My.Settings.RFCommunication = True Then
                 System.Threading.Thread.Sleep(600)
@@ -604,14 +602,14 @@ Partial Public Class frmProgress
             '@SSCZZ4
             While 1
                 Try
-                    packetResponse = frmMain.device.readFromDevice(yesNDed)
+                    packetResponse = frmMain.device.readFromDevice(cmdGS)
                 Catch ex As Exception
                     packetResponse = ""
                 End Try
                 If (packetResponse.IndexOf("SSC" + frmMain.device.convHex(Hex(msgNo), 2) + "4") <= 0) Then
-                    If (timeout <> 0) Then
+                    If (retries <> 0) Then
                         Application.DoEvents()
-                        timeout -= 1
+                        retries -= 1
                         System.Threading.Thread.Sleep(50)
                     Else
                         Application.DoEvents()
@@ -639,7 +637,7 @@ RestoreCursor:
         'Controls the hex value of the mobile  device in the communication by
         'adding 0 to a lower value from the max that can be reached
         Try
-            While CDbl((val.Length.ToString)) < dig
+            While val.Length < dig
                 val = "0" + val
             End While
             convHex = val
@@ -655,25 +653,24 @@ RestoreCursor:
     Private Function shrinkMulti(ByVal bigmulti As String, ByVal what As String) As String
         'Handle with memory restrictions of the mobile device. So if a value is repeated then it
         'is replaced with the smaller, to save device memory
-        Dim tmpemo As String = New String("")
-        Dim tmpintg As Integer
-        tmpintg = bigmulti.IndexOf(what, 0)
-        While (tmpintg >= 0)
-            If bigmulti.Substring(tmpintg, bigmulti.IndexOf("]", tmpintg) - tmpintg + 1) = tmpemo Then
-                bigmulti = bigmulti.Remove(tmpintg, bigmulti.IndexOf("]", tmpintg) - tmpintg + 1)
+        Dim lastTag As String = ""
+        Dim position As Integer
+        position = bigmulti.IndexOf(what, 0)
+        While (position >= 0)
+            If bigmulti.Substring(position, bigmulti.IndexOf("]", position) - position + 1) = lastTag Then
+                bigmulti = bigmulti.Remove(position, bigmulti.IndexOf("]", position) - position + 1)
             Else
-                tmpemo = bigmulti.Substring(tmpintg, bigmulti.IndexOf("]", tmpintg) - tmpintg + 1)
+                lastTag = bigmulti.Substring(position, bigmulti.IndexOf("]", position) - position + 1)
             End If
-            tmpintg = bigmulti.IndexOf(what, tmpintg + 1)
+            position = bigmulti.IndexOf(what, position + 1)
         End While
         shrinkMulti = bigmulti
     End Function
     Private Function localizeData(ByVal mydata As String) As String
-        Dim gg As Char
+        Dim ch As Char
         localizeData = ""
-        Dim tmepo As String = ""
         While mydata.Length > 0
-            gg = mydata.Chars(0)
+            ch = mydata.Chars(0)
             'This part of the function changes some specific characters of the
             'scenario code string, with another char of the device code set.
             'This is done in order to retain the locality of each language.
@@ -682,27 +679,26 @@ RestoreCursor:
 
             Select Case currentLanguage
                 Case ""
-                    gg = Chr(CodeSet1250(AscW(gg)))
+                    ch = Chr(CodeSet1250(AscW(ch)))
                 Case "el"
-                    gg = Chr(CodeSet1253(AscW(gg)))
+                    ch = Chr(CodeSet1253(AscW(ch)))
                 Case "de"
-                    gg = Chr(CodeSet1252(AscW(gg)))
+                    ch = Chr(CodeSet1252(AscW(ch)))
                 Case "fr-BE"
-                    gg = Chr(CodeSet1252(AscW(gg)))
+                    ch = Chr(CodeSet1252(AscW(ch)))
                 Case "nl-BE"
-                    gg = Chr(CodeSet1252(AscW(gg)))
+                    ch = Chr(CodeSet1252(AscW(ch)))
                 Case "sr"
-                    gg = Chr(CodeSet1250(AscW(gg)))
+                    ch = Chr(CodeSet1250(AscW(ch)))
                 Case "pt"
-                    gg = Chr(CodeSet1252(AscW(gg)))
+                    ch = Chr(CodeSet1252(AscW(ch)))
                 Case "es"
-                    gg = Chr(CodeSet1252(AscW(gg)))
+                    ch = Chr(CodeSet1252(AscW(ch)))
                 Case Else
-                    gg = Chr(CodeSet1250(AscW(gg)))
+                    ch = Chr(CodeSet1250(AscW(ch)))
             End Select
 
-            localizeData += gg
-            tmepo += "-" + Asc(gg).ToString
+            localizeData += ch
             mydata = mydata.Remove(0, 1)
         End While
     End Function
