@@ -410,7 +410,7 @@ Public Class clsAnimationFile
         Try
             ' Left-pads with zeros to dig characters, so a one-digit Hex result such as "A"
             ' becomes "0A".
-            While (val.Length.ToString < dig)
+            While (val.Length < dig)
                 val = "0" + val
             End While
             Return val

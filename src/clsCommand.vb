@@ -22,30 +22,28 @@ Public Class clsCommand
     Public Function cmdWrite() As ArrayList
         Try
             Dim cmdWriteFiles As New ArrayList
-            cmdWriteFiles.Clear()
             If FileType = "T" Or FileType = "G" Then
                 If MemoryType = "C" Or MemoryType = "V" Then
                     If FileNumber >= 1 And FileNumber <= 255 Then
-                        Dim tmpLength As Integer = DataField.Length
                         ' This is the index of the last 200-character block, so 450 characters
                         ' gives 2, meaning three blocks. An empty DataField gives Floor(-0.005) =
                         ' -1, which the next test folds into one block.
-                        Dim tmpa As Double = Math.Floor(CDec((CDbl(tmpLength.ToString) - 1) / 200))
-                        If tmpa <= 0 Then
-                            tmpa = 0
-                            BlockNumber = tmpa
+                        Dim lastBlock As Double = Math.Floor((DataField.Length - 1) / 200)
+                        If lastBlock <= 0 Then
+                            lastBlock = 0
+                            BlockNumber = lastBlock
                             ' A single block is numbered 0000. Block numbers are four hex digits.
                             cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber), 4) & DataField)
-                        ElseIf tmpa > 0 Then
+                        ElseIf lastBlock > 0 Then
                             Dim outString As String
                             ' Multi-block files number from 0001. After the loop BlockNumber
-                            ' equals tmpa, so the tail gets the next number: 450 characters gives
-                            ' 0001, 0002 and 0003, which holds the last 50.
-                            For BlockNumber = 0 To tmpa - 1
+                            ' equals lastBlock, so the tail gets the next number: 450 characters
+                            ' gives 0001, 0002 and 0003, which holds the last 50.
+                            For BlockNumber = 0 To lastBlock - 1
                                 outString = DataField.Substring(200 * BlockNumber, 200)
                                 cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
                             Next
-                            outString = DataField.Substring(200 * tmpa)
+                            outString = DataField.Substring(200 * lastBlock)
                             cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
                         Else
                             MsgBox("Negative Message Number!", MsgBoxStyle.Critical, "Error Code:C0001x0")
@@ -57,22 +55,21 @@ Public Class clsCommand
                     MsgBox("Wrong Memory Type!", MsgBoxStyle.Critical, "Error Code:C0007x0")
                 End If
             ElseIf FileType = "N" Then
-                Dim tmpLength As Integer = DataField.Length
                 ' Name files use 400-character blocks and carry filePath and a space instead of
                 ' memory type and file number. Neither memory type nor file number is checked
                 ' here.
-                Dim tmpa As Double = Math.Floor(CDec((CDbl(tmpLength.ToString) - 1) / 400))
-                If tmpa <= 0 Then
-                    tmpa = 0
-                    BlockNumber = tmpa
+                Dim lastBlock As Double = Math.Floor((DataField.Length - 1) / 400)
+                If lastBlock <= 0 Then
+                    lastBlock = 0
+                    BlockNumber = lastBlock
                     cmdWriteFiles.Add("W" & CStr(FileType) & filePath & Chr(32) & convHex(Hex(BlockNumber), 4) & DataField)
-                ElseIf tmpa > 0 Then
+                ElseIf lastBlock > 0 Then
                     Dim outString As String
-                    For BlockNumber = 0 To tmpa - 1
+                    For BlockNumber = 0 To lastBlock - 1
                         outString = DataField.Substring(400 * BlockNumber, 400)
                         cmdWriteFiles.Add("W" & CStr(FileType) & filePath & Chr(32) & convHex(Hex(BlockNumber + 1), 4) & outString)
                     Next
-                    outString = DataField.Substring(400 * tmpa)
+                    outString = DataField.Substring(400 * lastBlock)
                     ' The last block of a multi-block name file is marked FFFF instead of
                     ' numbered, so 900 characters gives 0001, 0002 and FFFF. A single block still
                     ' uses 0000.
@@ -95,7 +92,6 @@ Public Class clsCommand
     Public Function cmdRead(ByVal messNo As Integer) As String
         Try
             Dim cmdReadFiles As New ArrayList
-            cmdReadFiles.Clear()
             If FileType = "T" Or FileType = "G" Then
                 If MemoryType = "C" Or MemoryType = "V" Then
                     If FileNumber >= 1 And FileNumber <= 255 Then
@@ -221,9 +217,7 @@ Public Class clsCommand
     ''' </summary>
     Public Function convHex(ByVal val As String, ByVal dig As Integer) As String
         Try
-            ' The length string is compared with dig as a number, because a String compared with
-            ' an Integer is converted first.
-            While val.Length.ToString < dig
+            While val.Length < dig
                 val = "0" & val
             End While
             Return val

@@ -7,19 +7,19 @@ Imports System.Threading
 ''' </summary>
 Public Class clsDevice
     Public No As Integer = 1
-    Public ConnectionType As String = "Comm Port".ToCharArray
-    Public DeviceType As String = "All [Z]".ToCharArray
-    Public Description As String = "myDevice".ToCharArray
+    Public ConnectionType As String = "Comm Port"
+    Public DeviceType As String = "All [Z]"
+    Public Description As String = "myDevice"
     Public Password As String
     Public Openfor As String
-    Public PortNumber As String = "1".ToCharArray
-    Public DataBits As String = "8".ToCharArray
-    Public StopBits As String = "1".ToCharArray
-    Public Parity As String = "None".ToCharArray
-    Public Timeout As String = "500".ToCharArray
-    Public ReadTimeout As String = "500".ToCharArray
-    Public SecondaryTimeout As String = "50".ToCharArray
-    Public Address As String = "01".ToCharArray
+    Public PortNumber As String = "1"
+    Public DataBits As String = "8"
+    Public StopBits As String = "1"
+    Public Parity As String = "None"
+    Public Timeout As String = "500"
+    Public ReadTimeout As String = "500"
+    Public SecondaryTimeout As String = "50"
+    Public Address As String = "01"
     Public passProtected As Boolean = False
     Public okFlag As Boolean = False
     Public updateflag As Boolean = False
@@ -56,13 +56,12 @@ Public Class clsDevice
         If ConnectionType = "Comm Port" Then
 
             'Reads PC communication settings (wired,RF or BT)
-            Dim Selector As Boolean = True
             Dim BaudRateVar As Integer
             Dim DelayVar As Integer
             ' Select Case True picks the first setting that is True, so Bluetooth wins when both
             ' link flags are set. Radio waits 400 ms between steps and the other links wait 100
             ' ms.
-            Select Case Selector
+            Select Case True
                 Case My.Settings.BTCommunication
                     BaudRateVar = BT_BaudRate
                     DelayVar = 100
@@ -84,7 +83,6 @@ Public Class clsDevice
                 'Check for device connectivity and availability
                 Dim DeviceStatus As String = ""
                 Dim outstring As String = Chr(1) & "Z" & Address & Chr(2) & "PO" & Password & Chr(4)
-                outstring = outstring.ToCharArray
                 Dim Retries As Integer = 3
                 Do
                     ' A timeout exception from readFromDevice skips the retries and goes straight
@@ -118,7 +116,6 @@ Public Class clsDevice
             If ConnectionType = "Comm Port" Then
 
                 Dim outstring As String = Chr(1) & "Z" & Address & Chr(2) & "PC" & Chr(4)
-                outstring = outstring.ToCharArray
                 Dim DeviceStatus As String = ""
                 Dim Retries As Integer = 5
                 Do
@@ -157,9 +154,8 @@ Public Class clsDevice
     ''' </summary>
     Public Sub justOpenCommunication(Optional ByVal noMessages As Boolean = False)
         If ConnectionType = "Comm Port" Then
-            Dim Selector As Boolean = True
             Dim BaudRateVar As Integer
-            Select Case Selector
+            Select Case True
                 Case My.Settings.BTCommunication
                     BaudRateVar = BT_BaudRate
                 Case My.Settings.RFCommunication
@@ -195,9 +191,8 @@ Public Class clsDevice
     ''' </summary>
     Public Sub writeToDevice(ByVal writePacket As String)
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -218,9 +213,8 @@ Public Class clsDevice
 
 
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -236,7 +230,6 @@ Public Class clsDevice
         ' Packet layout is SOH, "Z", address, STX, command and path, ETX, four-digit hex checksum,
         ' EOT. The checksum covers command & path plus STX and ETX.
         Dim outstringDWN As String = Chr(1) & "Z" & Address & Chr(2) & command & pathAndFilename & Chr(3) & convHex(tempCheckSumDWN, 4) & Chr(4)
-        outstringDWN = outstringDWN.ToCharArray
 
         Dim retValue As String = ""
 
@@ -289,9 +282,8 @@ Public Class clsDevice
     Public Function readFromDevice(ByVal AskPacket As String) As String
 
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -302,7 +294,7 @@ Public Class clsDevice
 
         System.Threading.Thread.Sleep(DelayVar)
 
-        Dim tcpPacketReturnValue As String = ""
+        Dim reply As String = ""
 
         If ConnectionType = "Comm Port" Then
             m_CommPort.Write(AskPacket)
@@ -329,7 +321,7 @@ Public Class clsDevice
                 Else
                     If ch <> Chr(4) Then
                         Retries = ReadTimeout
-                        tcpPacketReturnValue = tcpPacketReturnValue & ch
+                        reply = reply & ch
                     Else
                         Exit Do
                     End If
@@ -337,7 +329,7 @@ Public Class clsDevice
             Loop
         End If
 
-        Return tcpPacketReturnValue
+        Return reply
 
     End Function
 
@@ -363,10 +355,9 @@ Public Class clsDevice
             For j As Integer = 0 To x.Length - 1
                 checksum = checksum + data(j)
             Next
-            ' Hex(2) and Hex(3) are the strings "2" and "3"; added to an Integer they convert to
-            ' numbers, so the sum also counts the STX (2) and ETX (3) bytes. Example: "RN" is 82 +
-            ' 78 + 5 = 165, returned as "A5".
-            checksum = checksum + (Hex(2)) + (Hex(3))
+            ' The sum also counts the STX (2) and ETX (3) bytes. Example: "RN" is 82 + 78 + 5 = 165,
+            ' returned as "A5".
+            checksum = checksum + 2 + 3
 
             calcCheckSum = Hex(checksum)
 
@@ -384,7 +375,7 @@ Public Class clsDevice
     Public Function convHex(ByVal val As String, ByVal dig As Integer) As String
         Try
 
-            Do While val.Length.ToString < dig
+            Do While val.Length < dig
                 val = "0" & val
             Loop
             convHex = val
@@ -446,9 +437,8 @@ Public Class clsDevice
 
     Public Function syncTimeDate() As Boolean
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -460,15 +450,15 @@ Public Class clsDevice
         System.Threading.Thread.Sleep(DelayVar)
 
         'Synchronize PC Time/Day with Device
-        Dim strFlaixeis1 As String
-        Dim strFlaixeis2 As String
-        Dim strFlaixeis3 As String
+        Dim timePacket As String
+        Dim datePacket As String
+        Dim summerTimePacket As String
         ' These packets always go to address 00, not to Address. Fields are zero-padded decimal.
         ' Example: 14:05:09 is sent as "140509", and the date ends with the DayOfWeek value. All
         ' fields come from one reading of the clock.
         Dim clockNow As Date = Date.Now
-        strFlaixeis1 = Chr(1) & "Z00" & Chr(2) & "SDT" & convHex(clockNow.Hour, 2) & convHex(clockNow.Minute, 2) & convHex(clockNow.Second, 2) & Chr(4)
-        strFlaixeis2 = Chr(1) & "Z00" & Chr(2) & "SDD" & convHex(clockNow.Day, 2) & convHex(clockNow.Month, 2) & convHex(clockNow.Year, 4) & clockNow.DayOfWeek & Chr(4)
+        timePacket = Chr(1) & "Z00" & Chr(2) & "SDT" & convHex(clockNow.Hour, 2) & convHex(clockNow.Minute, 2) & convHex(clockNow.Second, 2) & Chr(4)
+        datePacket = Chr(1) & "Z00" & Chr(2) & "SDD" & convHex(clockNow.Day, 2) & convHex(clockNow.Month, 2) & convHex(clockNow.Year, 4) & clockNow.DayOfWeek & Chr(4)
         Dim bDst As Char = "1"
         ' Any value other than 0 or 255 keeps the default "1".
         Select Case frmMain.DaylightSavingTime
@@ -477,7 +467,7 @@ Public Class clsDevice
             Case 255
                 bDst = "1"
         End Select
-        strFlaixeis3 = Chr(1) & "Z00" & Chr(2) & "SDM" & bDst & Chr(4)
+        summerTimePacket = Chr(1) & "Z00" & Chr(2) & "SDM" & bDst & Chr(4)
         Try
             ' connectDevice reports failure through its result, not an exception, so the writes go
             ' ahead either way. True only means no exception was raised, because nothing is read
@@ -486,13 +476,13 @@ Public Class clsDevice
                 connectDevice()
             End If
             Application.DoEvents()
-            writeToDevice(strFlaixeis2)
+            writeToDevice(datePacket)
             System.Threading.Thread.Sleep(DelayVar)
             Application.DoEvents()
-            writeToDevice(strFlaixeis1)
+            writeToDevice(timePacket)
             System.Threading.Thread.Sleep(DelayVar)
             Application.DoEvents()
-            writeToDevice(strFlaixeis3)
+            writeToDevice(summerTimePacket)
             System.Threading.Thread.Sleep(DelayVar)
             Application.DoEvents()
             syncTimeDate = True
@@ -504,9 +494,8 @@ Public Class clsDevice
 
     Public Sub setPassword(ByVal newPassword As String)
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -518,19 +507,19 @@ Public Class clsDevice
         System.Threading.Thread.Sleep(DelayVar)
 
         'New Device Password setting
-        Dim strFlaixos1 As String
-        Dim strFlaixos2 As String
+        Dim passwordPacket As String
+        Dim savePacket As String
         Try
             ' Password is not changed here, so a later connectDevice sends the old value unless
             ' the caller updates it. All exceptions are swallowed.
-            strFlaixos1 = Chr(1) & "Z" & Address & Chr(2) & "SK1" & newPassword & Chr(4)
-            strFlaixos2 = Chr(1) & "Z" & Address & Chr(2) & "ES3" & Chr(4)
+            passwordPacket = Chr(1) & "Z" & Address & Chr(2) & "SK1" & newPassword & Chr(4)
+            savePacket = Chr(1) & "Z" & Address & Chr(2) & "ES3" & Chr(4)
             If DevConnected = False Then
                 connectDevice()
             End If
-            writeToDevice(strFlaixos1)
+            writeToDevice(passwordPacket)
             System.Threading.Thread.Sleep(DelayVar)
-            writeToDevice(strFlaixos2)
+            writeToDevice(savePacket)
             'pause momnents for EEPROM writing
             System.Threading.Thread.Sleep(500)
             Application.DoEvents()
@@ -554,9 +543,8 @@ Public Class clsDevice
     Public Function readDeviceMemory(ByVal AskPacket As String, ByVal memoryPosition As String) As String
 
         'Reads PC communication settings (wired,RF or BT)
-        Dim Selector As Boolean = True
         Dim DelayVar As Integer
-        Select Case Selector
+        Select Case True
             Case My.Settings.BTCommunication
                 DelayVar = 100
             Case My.Settings.RFCommunication
@@ -568,7 +556,7 @@ Public Class clsDevice
 
         System.Threading.Thread.Sleep(DelayVar)
 
-        Dim tcpPacketReturnValue As String = ""
+        Dim reply As String = ""
         Dim memoryCheck As String
         Dim memoryCheck2 As String
         Dim endFound As Boolean = False
@@ -603,10 +591,10 @@ Public Class clsDevice
                     ' on. After the marker the next EOT is appended and ends the read, so unlike
                     ' readFromDevice the result keeps its final EOT.
                     If ch = Chr(4) And endFound = True Then
-                        tcpPacketReturnValue = tcpPacketReturnValue & ch
+                        reply = reply & ch
                     Else
-                        tcpPacketReturnValue = tcpPacketReturnValue & ch
-                        If tcpPacketReturnValue.IndexOf(memoryCheck) > -1 Or tcpPacketReturnValue.IndexOf(memoryCheck2) > -1 Then
+                        reply = reply & ch
+                        If reply.IndexOf(memoryCheck) > -1 Or reply.IndexOf(memoryCheck2) > -1 Then
                             endFound = True
                         End If
 
@@ -616,7 +604,7 @@ Public Class clsDevice
 
                     If ch <> Chr(4) Then
                         Retries = Timeout
-                        tcpPacketReturnValue = tcpPacketReturnValue & ch
+                        reply = reply & ch
                     Else
                         Exit Do
                     End If
@@ -624,7 +612,7 @@ Public Class clsDevice
             Loop
         End If
 
-        Return tcpPacketReturnValue
+        Return reply
 
     End Function
 

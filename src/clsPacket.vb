@@ -28,14 +28,13 @@ Public Class clsPacket
             ' overwrites.
             TypeCode = typeCd
             AddressField = AddressFld
-            Dim packRes As New String("")
+            Dim packRes As String = ""
             CommandData.DataField = dataField
             CommandData.FileNumber = messageNo
             CommandData.FileType = fileType
             CommandData.MemoryType = memType
             CommandData.filePath = path
-            Dim commandAr As New ArrayList
-            commandAr = CommandData.cmdWrite
+            Dim commandAr As ArrayList = CommandData.cmdWrite
             Dim x As Integer
             For x = 0 To commandAr.Count - 1
                 Checksum = calcCheckSum(commandAr.Item(x))
@@ -144,10 +143,9 @@ Public Class clsPacket
             For u As Integer = 0 To x.Length - 1
                 result = result + comArray(u)
             Next
-            ' Hex(2) and Hex(3) are the strings "2" and "3". The addition turns them back into
-            ' numbers, so this adds 5, the codes of STX and ETX. For example, "AB" gives 65+66+5 =
-            ' 136, returned as "88".
-            result = result + Hex(2) + Hex(3)
+            ' The codes of STX and ETX are added too, so "AB" gives 65+66+5 = 136, returned as
+            ' "88".
+            result = result + Asc(STX) + Asc(ETX)
             Return Hex(result)
         Catch ex As Exception
             MsgBox(ex.Message, , "Error Code:C0023x0")

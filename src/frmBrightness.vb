@@ -28,7 +28,7 @@ Public Class frmBrightness
 
     Private Sub btnSetBrightness_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetBrightness.Click
         Dim cmdStr1, cmdStr2 As String
-        Dim basic_cmdStr As String
+        Dim cmdStrSave As String
         Dim tempAdd As String
         tempAdd = frmMain.device.Address
         Try
@@ -36,9 +36,9 @@ Public Class frmBrightness
             ' hex digits: base "01" and unit 3 give "03". The base address is put back before
             ' leaving.
             frmMain.device.Address = frmMain.device.convHex(Hex(CInt("&H" & frmMain.device.Address) + CInt(ComboBoxSelectDevice.Text) - 1), 2)
-            basic_cmdStr = Chr(1) & "Z" & frmMain.device.Address & Chr(2) & "ES3" & Chr(4)
-            cmdStr1 = New String("")
-            cmdStr2 = New String("")
+            cmdStrSave = Chr(1) & "Z" & frmMain.device.Address & Chr(2) & "ES3" & Chr(4)
+            cmdStr1 = ""
+            cmdStr2 = ""
 
             If RadioButtonManual.Checked = True Then
                 ' The level goes out as two hex digits followed by mode "00": level 10 sends
@@ -75,7 +75,7 @@ Public Class frmBrightness
                 Threading.Thread.Sleep(200)
             End If
             ' The "ES3" command is always sent last, after the brightness commands.
-            frmMain.device.writeToDevice(basic_cmdStr)
+            frmMain.device.writeToDevice(cmdStrSave)
 
             Me.Cursor = Cursors.WaitCursor
             Threading.Thread.Sleep(2000)
@@ -96,7 +96,7 @@ Public Class frmBrightness
         frmMain.device.Address = frmMain.device.convHex(Hex(CInt("&H" & frmMain.device.Address) + CInt(ComboBoxSelectDevice.Text) - 1), 2)
         Dim cmdStr1 As String = Chr(1) & "Z" & frmMain.device.Address & Chr(2) & "F%" & Chr(4)
         Dim tempResp As String
-        Dim JojoStr As String
+        Dim mode As String
         Dim tempval As Integer
         Dim cmdStr2 As String = Chr(1) & "Z" & frmMain.device.Address & Chr(2) & "F%L" & Chr(4)
 
@@ -121,8 +121,8 @@ Public Class frmBrightness
                 tempval = "&H" & tempResp.Substring(2, 2)
                 ' The parsed level must lie within 1 to 16, the track bar range.
                 TrackBarManualBrightnessLevel.Value = tempval
-                JojoStr = tempResp.Substring(4, 2)
-                Select Case JojoStr
+                mode = tempResp.Substring(4, 2)
+                Select Case mode
                     Case "00" : RadioButtonManual.Checked = True
                     Case "11"
                     Case "22" : RadioButtonAutomatic.Checked = True
@@ -154,7 +154,7 @@ Public Class frmBrightness
     ''' </summary>
     Public Function convHex(ByVal val As String, ByVal dig As Integer) As String
         Try
-            While (val.Length.ToString) < dig
+            While val.Length < dig
                 val = "0" & val
             End While
             Return val

@@ -426,9 +426,9 @@ again:
     Public Function convHex(ByVal val As String, ByVal dig As Integer) As String
         Try
 
-            ' Length.ToString is compared with an Integer, so VB compares them as numbers. "A"
-            ' with dig 2 becomes "0A". A value already dig long or longer is returned unchanged.
-            While val.Length.ToString < dig
+            ' "A" with dig 2 becomes "0A". A value already dig long or longer is returned
+            ' unchanged.
+            While val.Length < dig
                 val = "0" & val
             End While
             Return val

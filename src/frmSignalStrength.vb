@@ -23,9 +23,9 @@ Public Class frmSignalStrength
     Private Sub TimerSignalStrength_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerSignalStrength.Tick
         TimerSignalStrength.Stop()
         Try
-            Dim strSentSignal As String = New String(CType("" & Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "SP" & Chr(&H4), Char()))
-            Dim strResponse As String = New String(CType("" & Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "GP" & Chr(&H4), Char()))
-            Dim strSentSignalStrength As String = New String(CType("" & Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "E50000,0000" & Chr(&H4), Char()))
+            Dim strSentSignal As String = Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "SP" & Chr(&H4)
+            Dim strResponse As String = Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "GP" & Chr(&H4)
+            Dim strSentSignalStrength As String = Chr(&H1) & "Z" & frmMain.device.Address & Chr(&H2) & "E50000,0000" & Chr(&H4)
             Dim strResponseStrength As String
             Dim signalStrength1 As Integer
             Dim signalStrength2 As Integer

@@ -15,7 +15,7 @@ Module mdlCommPort
     Friend m_ModemPort As Integer = 0
     Friend WithEvents TimerReadCommPort As New Timers.Timer
     Public opt As Boolean = False
-    Public tmpSTR As String = New String(CType("", Char()))
+    Public tmpSTR As String = ""
     'Language of the texts sent to the device (frmProgress.localizeData)
     Public currentLanguage As String = "el"
 
@@ -41,7 +41,7 @@ Module mdlCommPort
     End Sub
 
     Public Function readPortResponse() As String
-        Dim sChar As String = New String(CType("", Char()))
+        Dim sChar As String = ""
         System.Windows.Forms.Application.DoEvents()
         Try
             m_CommPort.Read(1)
@@ -77,7 +77,7 @@ Module mdlCommPort
     Public Sub userCommand(ByVal cmdSeq As String)
 
         Dim BaudRate As Integer
-        tmpSTR = New String(CType("", Char()))
+        tmpSTR = ""
         ' Assigning a new instance to the WithEvents field rebinds the Handles clause, so Elapsed
         ' still fires every 100 ms. The previous timer is released first.
         TimerReadCommPort.Dispose()
