@@ -32,7 +32,7 @@ Partial Public Class frmMain
     Private Sub SetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetToolStripMenuItem.Click
         Cursor = Cursors.WaitCursor
         ' [ Set custom settings form properties ]
-        Dim SetupDialog As New frmBrightness
+        Dim brightnessDialog As New frmBrightness
         Me.Enabled = False
         Me.BackColor = Color.Gray
         GroupBoxAnimations.BackColor = Color.Gray
@@ -46,8 +46,8 @@ Partial Public Class frmMain
 
         Dim tempColor As Color = lblDeviceInfo.BackColor
         lblDeviceInfo.BackColor = Color.Gray
-        SetupDialog.StartPosition = FormStartPosition.CenterParent
-        SetupDialog.ShowDialog()
+        brightnessDialog.StartPosition = FormStartPosition.CenterParent
+        brightnessDialog.ShowDialog()
         Me.BackColor = System.Drawing.SystemColors.Control
         GroupBoxAnimations.BackColor = System.Drawing.SystemColors.Control
         GroupBox1.BackColor = System.Drawing.SystemColors.Control
@@ -76,24 +76,24 @@ Partial Public Class frmMain
         If ComboBoxAnimationLibrary.Text = "-- Empty Space --" Then Exit Sub
         If ComboBoxAnimationLibrary.SelectedIndex = 0 Then ' if selected index is template  offset = 100 (small template animations are saved on 100 - 255 space..)
             If ComboBoxTemplate.SelectedIndex = 0 Then Exit Sub
-            Dim numberOfFileLokal As String = ComboBoxTemplate.SelectedIndex
+            Dim fileNumber As String = ComboBoxTemplate.SelectedIndex
             Try
                 deleteFileFromDevice((ComboBoxTemplate.SelectedIndex + 100).ToString)
-                deleteEntryFromFile_Small(numberOfFileLokal)
-                deleteAnimFile_Small(numberOfFileLokal)
+                deleteEntryFromFile_Small(fileNumber)
+                deleteAnimFile_Small(fileNumber)
 
             Catch ex As Exception
                 MessageBox.Show("Αποτυχία διαγραφής αρχείου")
                 Exit Sub
             End Try
         Else
-            Dim numberOfFileLokal As String = ComboBoxAnimationLibrary.SelectedIndex
-            Dim descriptionLokal As String = ComboBoxAnimationLibrary.Text
+            Dim fileNumber As String = ComboBoxAnimationLibrary.SelectedIndex
+            Dim description As String = ComboBoxAnimationLibrary.Text
             Try
-                deleteFileFromDevice(numberOfFileLokal)
-                deleteEntryFromMMDLs(descriptionLokal)
-                deleteEntryFromFile(numberOfFileLokal)
-                deleteAnimFile(numberOfFileLokal)
+                deleteFileFromDevice(fileNumber)
+                deleteEntryFromMMDLs(description)
+                deleteEntryFromFile(fileNumber)
+                deleteAnimFile(fileNumber)
             Catch ex As Exception
                 MessageBox.Show("Αποτυχία διαγραφής αρχείου")
                 Exit Sub
@@ -129,9 +129,9 @@ Partial Public Class frmMain
 
         Dim tempColor As Color = lblDeviceInfo.BackColor
         lblDeviceInfo.BackColor = Color.Gray
-        Dim socketSetupDialog As New frmSetPassword
-        socketSetupDialog.StartPosition = FormStartPosition.CenterParent
-        With socketSetupDialog
+        Dim passwordDialog As New frmSetPassword
+        passwordDialog.StartPosition = FormStartPosition.CenterParent
+        With passwordDialog
             .ShowDialog()
         End With
 
@@ -158,19 +158,19 @@ Partial Public Class frmMain
 
     Private Sub ToolStripMenuItemResetDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemResetDevice.Click
         If TstDeviceConnected(True) = False Then Exit Sub
-        Dim socket As String = device.Address
-        Dim stopString As String = Chr(1) & "Z00" & Chr(2) & "SF" & "" & Chr(4) ' "Exit animation and go into playlist mode"
+        Dim baseAddress As String = device.Address
+        Dim stopString As String = Chr(1) & "Z00" & Chr(2) & "SF" & Chr(4) ' "Exit animation and go into playlist mode"
 
         device.disconnectDevice(True)
 
         For i As Int16 = 0 To device.No - 1
-            device.Address = (convHex(Hex(CInt("&H" & socket) + i), 2))
+            device.Address = (convHex(Hex(CInt("&H" & baseAddress) + i), 2))
             If i = 0 Then
-                If device.connectDevice(True, False) = False Then device.Address = socket : Exit Sub
+                If device.connectDevice(True, False) = False Then device.Address = baseAddress : Exit Sub
             Else
-                If device.connectDevice(False, False) = False Then device.Address = socket : Exit Sub
+                If device.connectDevice(False, False) = False Then device.Address = baseAddress : Exit Sub
             End If
-            device.Address = socket
+            device.Address = baseAddress
         Next
         device.writeToDevice(stopString)
 
@@ -202,9 +202,9 @@ Partial Public Class frmMain
         ' Set custom settings form properties ]
         Dim tempColor As Color = lblDeviceInfo.BackColor
         lblDeviceInfo.BackColor = Color.Gray
-        Dim socketSetupDialog As New frmSignalStrength
-        socketSetupDialog.StartPosition = FormStartPosition.CenterParent
-        With socketSetupDialog
+        Dim signalStrengthDialog As New frmSignalStrength
+        signalStrengthDialog.StartPosition = FormStartPosition.CenterParent
+        With signalStrengthDialog
             .ShowDialog()
         End With
         Me.BackColor = System.Drawing.SystemColors.Control
@@ -354,10 +354,10 @@ Partial Public Class frmMain
     End Sub
 
     Sub deleteFileFromDevice(ByVal numberOfFile As String)
-        Dim socket As String = device.Address
+        Dim baseAddress As String = device.Address
         Dim deleteString As String = Chr(1) & "Z00" & Chr(2) & "SEflash:\G\" & numberOfFile & ".adf" & Chr(4)
         For i As Int16 = 0 To device.No - 1
-            device.Address = (convHex(Hex(CInt("&H" & socket) + i), 2))
+            device.Address = (convHex(Hex(CInt("&H" & baseAddress) + i), 2))
             If i = 0 Then
                 If device.DevConnected = False Then
                     device.connectDevice(True, False)
@@ -367,7 +367,7 @@ Partial Public Class frmMain
                     device.connectDevice(False, False)
                 End If
             End If
-            device.Address = socket
+            device.Address = baseAddress
         Next
         device.writeToDevice(deleteString)
 
@@ -425,12 +425,10 @@ Partial Public Class frmMain
             Dim tempString2 As String = CStr(tempList.Item(i))
             If tempString2.IndexOf("FileInMemoryDoesNotExist.cadf") > 0 Then
                 Dim tempIndex As Integer = tempString2.IndexOf("=")
-                Dim tempNumberLokal As Integer = CInt(tempString2.Substring(4, tempIndex - 4))
-                Return tempNumberLokal
+                Return CInt(tempString2.Substring(4, tempIndex - 4))
             End If
         Next
-        Dim tempCount As Integer = tempList.Count + 1
-        Return tempCount
+        Return tempList.Count + 1
     End Function
 
     Private Function detectFreeMemoryPosition_Small()
@@ -449,25 +447,23 @@ Partial Public Class frmMain
             Dim tempString2 As String = CStr(tempList.Item(i))
             If tempString2.IndexOf("FileInMemoryDoesNotExist.madf") > 0 Then
                 Dim tempIndex As Integer = tempString2.IndexOf("=")
-                Dim tempNumberLokal As Integer = CInt(tempString2.Substring(9, tempIndex - 9))
-                Return tempNumberLokal
+                Return CInt(tempString2.Substring(9, tempIndex - 9))
             End If
         Next
-        Dim tempCount As Integer = tempList.Count + 1
-        Return tempCount
+        Return tempList.Count + 1
     End Function
 
 
 
     Private Function newEntry(Optional ByVal small As Object = False) As Boolean
         Dim fileName As String
-        Dim destinationFile As String
+        Dim fileExtension As String
         If small Then
             fileName = "Animations_Small.ini"
-            destinationFile = ".madf"
+            fileExtension = ".madf"
         Else
             fileName = "Animations.ini"
-            destinationFile = ".cadf"
+            fileExtension = ".cadf"
         End If
         Dim tempList As New ArrayList
         Dim fileList As New StreamReader(Application.StartupPath & "\Animations\" & fileName, System.Text.Encoding.Default)
@@ -482,7 +478,7 @@ Partial Public Class frmMain
         'Find the line that starts with cadf (the filename)
         For i As Integer = 0 To tempList.Count - 1
             Dim tempString2 As String = CStr(tempList.Item(i))
-            If tempString2.IndexOf("FileInMemoryDoesNotExist" & destinationFile) > 0 Then
+            If tempString2.IndexOf("FileInMemoryDoesNotExist" & fileExtension) > 0 Then
                 Return False
             End If
         Next
@@ -491,13 +487,13 @@ Partial Public Class frmMain
 
     Private Sub modifyExistingEntry(ByRef position As Integer, ByVal fileName As String, Optional ByVal small As Boolean = False)
         Dim fileStringIni As String
-        Dim destinationFile As String
+        Dim fileExtension As String
         If small = True Then
             fileStringIni = "Animations_Small.ini"
-            destinationFile = ".madf"
+            fileExtension = ".madf"
         Else
             fileStringIni = "Animations.ini"
-            destinationFile = ".cadf"
+            fileExtension = ".cadf"
         End If
 
         Dim tempList As New ArrayList
@@ -511,10 +507,8 @@ Partial Public Class frmMain
         fileList.Close()
 
         'Find the line that starts with cadf (the filename)
-        Dim strTemp1 As String
-        Dim strTemp10 As String = CStr(tempList.Item(position - 1))
-        strTemp1 = strTemp10.Replace("FileInMemoryDoesNotExist" & destinationFile, fileName)
-        tempList.Item(position - 1) = strTemp1
+        Dim entry As String = CStr(tempList.Item(position - 1))
+        tempList.Item(position - 1) = entry.Replace("FileInMemoryDoesNotExist" & fileExtension, fileName)
         Dim fileListWriter As New StreamWriter(Application.StartupPath & "\Animations\" & fileStringIni, False, System.Text.Encoding.Default)
         For Each item As String In tempList
             fileListWriter.WriteLine(item)
@@ -549,17 +543,15 @@ Partial Public Class frmMain
         Loop
         fileList.Close()
 
-        Dim tempCount As Integer
-        Dim tempString5 As String
-        Dim tempIndex As Integer
+        Dim lastIndex As Integer
+        Dim lastEntry As String
         Do
             ' A list emptied of its last placeholder is written back empty.
             If tempList.Count = 0 Then Exit Do
-            tempCount = tempList.Count - 1
-            tempString5 = CStr(tempList.Item(tempCount))
-            If tempString5.IndexOf("FileInMemoryDoesNotExist") > 0 Then tempList.RemoveAt(tempCount)
+            lastIndex = tempList.Count - 1
+            lastEntry = CStr(tempList.Item(lastIndex))
+            If lastEntry.IndexOf("FileInMemoryDoesNotExist") > 0 Then tempList.RemoveAt(lastIndex)
             If tempList.Count = 0 Then Exit Do
-            tempIndex = tempList.Item(tempList.Count - 1).IndexOf("FileInMemoryDoesNotExist")
         Loop While tempList.Item(tempList.Count - 1).IndexOf("FileInMemoryDoesNotExist") > 0
         Dim fileListWriter As New StreamWriter(Application.StartupPath & "\Animations\" & fileString, False, System.Text.Encoding.Default)
         For Each item As String In tempList

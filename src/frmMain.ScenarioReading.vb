@@ -32,7 +32,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Function readScenarioPosition()
-        Dim queryPosStr, tmpPos, position As String
+        Dim queryPosStr, reply, position As String
 
         queryPosStr = Chr(1) & "Z" & convHex(device.Address, 2) & Chr(2) & "RTC5A" & Chr(4)
 
@@ -42,12 +42,12 @@ Partial Public Class frmMain
             device.connectDevice(True, False)
         End If
 
-        tmpPos = device.readFromDevice(queryPosStr) 'Read a memory position
+        reply = device.readFromDevice(queryPosStr) 'Read a memory position
 
         ' Only the two characters after "XC" are taken; a reply without "XC" yields "None", which
         ' the caller treats as nothing to load.
-        If tmpPos.IndexOf("XC") > -1 Then
-            position = tmpPos.Substring(tmpPos.IndexOf("XC") + 2, 2) 'mm or nn or 00
+        If reply.IndexOf("XC") > -1 Then
+            position = reply.Substring(reply.IndexOf("XC") + 2, 2) 'mm or nn or 00
         Else
             position = "None"
         End If
@@ -78,10 +78,10 @@ Partial Public Class frmMain
             text = text.Substring(text.IndexOf(Chr(4)) + 1)
         End While
 
-        Dim starts As ArrayList
+        Dim entries As ArrayList
         Dim j, strLength As Integer
 
-        starts = New ArrayList
+        entries = New ArrayList
 
         ' Each pass cuts one entry off the front: an entry runs up to and including "[np]", and
         ' the last one takes whatever remains. For example, "A[np]B" gives "A[np]" and then "B".
@@ -94,33 +94,33 @@ Partial Public Class frmMain
                 strLength = message.Length
             End If
 
-            starts.Add(message.Substring(0, strLength))
-            ' starts(j) is always a prefix of message, so removing its first occurrence drops
+            entries.Add(message.Substring(0, strLength))
+            ' entries(j) is always a prefix of message, so removing its first occurrence drops
             ' exactly the entry just taken.
-            message = replaceFirst(message, starts(j), Nothing)
+            message = replaceFirst(message, entries(j), Nothing)
             j = j + 1
         End While
 
 
         Dim anim As clsSelectedAnim
-        Dim tmp As String
-        Dim tmpInt As Integer
+        Dim entry As String
+        Dim flashDigit As Integer
 
         anims = New ArrayList
 
-        For i As Integer = 0 To starts.Count - 1
+        For i As Integer = 0 To entries.Count - 1
 
-            tmp = starts(i)
+            entry = entries(i)
             anim = New clsSelectedAnim
 
-            If tmp.IndexOf("[et2]") > -1 Then 'Template Animation
+            If entry.IndexOf("[et2]") > -1 Then 'Template Animation
 
                 ' The digits between "[pt" and "o0]" are divided by 10. For example, "[pt50o0]"
                 ' gives a duration of 5.
-                anim.duration = CInt(tmp.Substring(tmp.IndexOf("[pt") + 3, tmp.IndexOf("o0]") - tmp.IndexOf("[pt") - 3)) / 10
+                anim.duration = CInt(entry.Substring(entry.IndexOf("[pt") + 3, entry.IndexOf("o0]") - entry.IndexOf("[pt") - 3)) / 10
 
-                If tmp.IndexOf("[fo") > -1 Then
-                    anim.FontIndex = CInt((tmp.Substring(tmp.IndexOf("[fo") + 3, tmp.IndexOf("][xy,1,1,") - tmp.IndexOf("[fo") - 3)))
+                If entry.IndexOf("[fo") > -1 Then
+                    anim.FontIndex = CInt((entry.Substring(entry.IndexOf("[fo") + 3, entry.IndexOf("][xy,1,1,") - entry.IndexOf("[fo") - 3)))
                 Else
                     anim.FontIndex = 2 'empty
                 End If
@@ -132,11 +132,11 @@ Partial Public Class frmMain
 
                 ' The marker is 15 characters long, so +15 is the single flash digit: 3 means
                 ' steady, 4 means flashing, and any other value leaves the default.
-                tmpInt = CInt(tmp.Substring(tmp.IndexOf("[f51,99,48,3,1,") + 15, 1))
+                flashDigit = CInt(entry.Substring(entry.IndexOf("[f51,99,48,3,1,") + 15, 1))
 
-                If tmpInt = 3 Then
+                If flashDigit = 3 Then
                     anim.line1Flashing = False
-                ElseIf tmpInt = 4 Then
+                ElseIf flashDigit = 4 Then
                     anim.line1Flashing = True
                 End If
 
@@ -144,32 +144,32 @@ Partial Public Class frmMain
                 ' line2Data stays empty.
                 If anim.FontIndex = 0 Then
 
-                    tmpInt = CInt(tmp.Substring(tmp.IndexOf("[f51,99,48,3,2,") + 15, 1))
+                    flashDigit = CInt(entry.Substring(entry.IndexOf("[f51,99,48,3,2,") + 15, 1))
 
-                    If tmpInt = 3 Then
+                    If flashDigit = 3 Then
                         anim.line2Flashing = False
-                    ElseIf tmpInt = 4 Then
+                    ElseIf flashDigit = 4 Then
                         anim.line2Flashing = True
                     End If
                 End If
 
-                If tmp.IndexOf("[a") > -1 Then
+                If entry.IndexOf("[a") > -1 Then
                     ' The three digits after "[a" are offset by 100. For example, "[a103" gives
                     ' template 3.
-                    anim.TemplateIndex = CDbl(tmp.Substring(tmp.IndexOf("[a") + 2, 3)) - 100
+                    anim.TemplateIndex = CDbl(entry.Substring(entry.IndexOf("[a") + 2, 3)) - 100
                 End If
 
                 If anim.FontIndex = 0 Then 'font condencedBold
 
                     ' +16 starts just after the flash digit and its comma, so the text runs from
                     ' there to the next position tag.
-                    anim.line1Data = tmp.Substring(tmp.IndexOf("[f51,99,48,3,1,") + 16, tmp.IndexOf("][xy,1,10") - tmp.IndexOf("[f51,99,48,3,1,") - 16)
+                    anim.line1Data = entry.Substring(entry.IndexOf("[f51,99,48,3,1,") + 16, entry.IndexOf("][xy,1,10") - entry.IndexOf("[f51,99,48,3,1,") - 16)
                     anim.line1Data = replaceInfo(anim.line1Data)
 
-                    anim.line2Data = tmp.Substring(tmp.IndexOf("[f51,99,48,3,2,") + 16, tmp.IndexOf("][xy,81") - tmp.IndexOf("[f51,99,48,3,2,") - 16)
+                    anim.line2Data = entry.Substring(entry.IndexOf("[f51,99,48,3,2,") + 16, entry.IndexOf("][xy,81") - entry.IndexOf("[f51,99,48,3,2,") - 16)
                     anim.line2Data = replaceInfo(anim.line2Data)
                 Else
-                    anim.line1Data = tmp.Substring(tmp.IndexOf("[f51,99,48,3,1,") + 16, tmp.IndexOf("][xy,81") - tmp.IndexOf("[f51,99,48,3,1,") - 16)
+                    anim.line1Data = entry.Substring(entry.IndexOf("[f51,99,48,3,1,") + 16, entry.IndexOf("][xy,81") - entry.IndexOf("[f51,99,48,3,1,") - 16)
                     anim.line1Data = replaceInfo(anim.line1Data)
                 End If
 
@@ -196,14 +196,14 @@ Partial Public Class frmMain
 
             Else
 
-                anim.duration = CInt(tmp.Substring(tmp.IndexOf("[pt") + 3, tmp.IndexOf("o0]") - tmp.IndexOf("[pt") - 3)) / 10
+                anim.duration = CInt(entry.Substring(entry.IndexOf("[pt") + 3, entry.IndexOf("o0]") - entry.IndexOf("[pt") - 3)) / 10
 
-                If tmp.IndexOf("[np]") > -1 Then
+                If entry.IndexOf("[np]") > -1 Then
                     ' With a trailing "][np]" the last 5 characters are left out; otherwise only
                     ' the closing "]" is. For example, "...][a12][np]" gives 12.
-                    anim.animIndex = CInt(tmp.Substring(tmp.IndexOf("][a") + 3, tmp.Length - 5 - tmp.IndexOf("][a") - 3))
+                    anim.animIndex = CInt(entry.Substring(entry.IndexOf("][a") + 3, entry.Length - 5 - entry.IndexOf("][a") - 3))
                 Else
-                    anim.animIndex = CInt(tmp.Substring(tmp.IndexOf("][a") + 3, tmp.Length - 1 - tmp.IndexOf("][a") - 3))
+                    anim.animIndex = CInt(entry.Substring(entry.IndexOf("][a") + 3, entry.Length - 1 - entry.IndexOf("][a") - 3))
                 End If
 
                 ' The library combo is used here only to look up the display name, then it is
@@ -283,7 +283,7 @@ Partial Public Class frmMain
     End Function
 
     Function getFirmware() As String
-        Dim queryStr, text, firmw As String
+        Dim queryStr, text, firmware As String
 
         ' This query carries a 4-digit hex checksum over the same command text; the RTC queries in
         ' this form do not.
@@ -295,32 +295,32 @@ Partial Public Class frmMain
 
         text = device.readFromDevice(queryStr)
         ' The firmware string is the text between "E)8" and the first Chr(3) of the reply.
-        firmw = text.Substring(text.IndexOf("E)8") + 3, text.IndexOf(Chr(3)) - text.IndexOf("E)8") - 3)
+        firmware = text.Substring(text.IndexOf("E)8") + 3, text.IndexOf(Chr(3)) - text.IndexOf("E)8") - 3)
 
-        Return firmw
+        Return firmware
     End Function
 
     Private Function midString(ByVal total As String, ByVal position As String) As String
 
-        Dim Start As String
-        Dim Till As String
+        Dim startMarker As String
+        Dim endMarker As String
 
-        Dim final As String
+        Dim payload As String
 
-        Start = Chr(2) & "WTC" & position
-        Till = Chr(3)
+        startMarker = Chr(2) & "WTC" & position
+        endMarker = Chr(3)
 
         Try
             ' The offset of 10 from the start of the marker skips the 6-character marker itself
             ' (for a two-character position) plus the next 4 characters.
-            final = total.Substring(total.IndexOf(Start) + 10, total.IndexOf(Till) - total.IndexOf(Start) - 10)
+            payload = total.Substring(total.IndexOf(startMarker) + 10, total.IndexOf(endMarker) - total.IndexOf(startMarker) - 10)
             ' Strip any markers left in the slice so only payload text is concatenated.
-            final = final.Replace(Start, "").Replace(Till, "")
+            payload = payload.Replace(startMarker, "").Replace(endMarker, "")
         Catch ex As Exception
 
         End Try
 
-        Return final
+        Return payload
     End Function
 
     Private Sub scenario1()
