@@ -46,14 +46,10 @@ Public Class clsGraphic
                     End If
                     If initial = 0 Then
                         If Not ignore Then
-                            Dim hex As Object
-                            Dim conv As Object
                             ' Each kept character must be a hex digit and becomes four bits, most
                             ' significant first, so "A" gives "1010". A non-hex character throws
                             ' here, outside the Try below, and reaches the caller.
-                            hex = CInt("&H" & Me.grph_Data(i))
-                            conv = DecToBin(hex, 4)
-                            str = str & conv
+                            str = str & DecToBin(CInt("&H" & Me.grph_Data(i)), 4)
                         End If
                     Else
                         initial -= 1
@@ -65,7 +61,6 @@ Public Class clsGraphic
                 Next
                 Try
                     bmFb = New System.Drawing.Bitmap(grph_Width * zoom, grph_Height * zoom)
-                    Dim tempLen As Object = str.Length
                     Dim count As Integer = 0
                     Dim t As Int16 = 0
                     ' With zoom above 1, each cell paints only zoom-1 pixels square and leaves a
@@ -122,7 +117,6 @@ Public Class clsGraphic
                 Dim bmFbG As System.Drawing.Bitmap
                 Try
                     bmFbG = New System.Drawing.Bitmap(grph_Width * zoom, grph_Height * zoom)
-                    Dim tempLen As Object = strG.Length
                     Dim count As Integer = 0
                     Dim t As Int16 = 0
                     If zoom > 1 Then
@@ -187,7 +181,6 @@ Public Class clsGraphic
                 Dim bmFbC As System.Drawing.Bitmap
                 Try
                     bmFbC = New System.Drawing.Bitmap(grph_Width * zoom, grph_Height * zoom)
-                    Dim tempLen As Object = str.Length
                     Dim count As Integer = 0
                     Dim t As Int16 = 0
                     If zoom > 1 Then
@@ -246,7 +239,7 @@ Public Class clsGraphic
             'We are checking if the bit is high (1) or low(0) in the number
             BinValue = ((DeciValue And CLng(Math.Pow(2, Loop1))) / (Math.Pow(2, Loop1))) & BinValue
         Next
-        Return (BinValue)
+        Return BinValue
     End Function
 
 End Class
