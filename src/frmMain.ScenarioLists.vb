@@ -24,14 +24,14 @@ Partial Public Class frmMain
     ''' The result is discarded. On the first row or with no selection, nothing moves.
     ''' </summary>
     Private Sub ButtonUpOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUpOpen.Click
-        Dim _bool As Boolean = performUPOpen()
+        performUPOpen()
     End Sub
 
     ''' <summary>
     ''' The result is discarded. On the last row or with no selection, nothing moves.
     ''' </summary>
     Private Sub ButtonDownOpen_Click(sender As System.Object, e As System.EventArgs) Handles ButtonDownOpen.Click
-        Dim _bool As Boolean = performDOWNOpen()
+        performDOWNOpen()
     End Sub
 
     ''' <summary>
@@ -41,7 +41,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ButtonTopOpen_Click(sender As System.Object, e As System.EventArgs) Handles ButtonTopOpen.Click
         ' dipli
-        While ((performUPOpen()))
+        While performUPOpen()
         End While
     End Sub
 
@@ -50,7 +50,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ButtonBottomOpen_Click(sender As System.Object, e As System.EventArgs) Handles ButtonBottomOpen.Click
         ' dipli
-        While ((performDOWNOpen()))
+        While performDOWNOpen()
         End While
     End Sub
 
@@ -76,8 +76,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ButtonRemoveAllOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveAllOpen.Click
         Try
-            Dim cnt As Integer = MMDLsOpen.Count
-            MMDLsOpen.RemoveRange(0, cnt)
+            MMDLsOpen.RemoveRange(0, MMDLsOpen.Count)
             btnCancel_Click(New Object, New System.EventArgs)
             loadAnimationList(1)
         Catch ex As Exception
@@ -168,22 +167,22 @@ Partial Public Class frmMain
     ''' with list number 2.
     ''' </summary>
     Private Sub ButtonUpClosed_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonUpClosed.Click
-        Dim _bool As Boolean = performUPClosed()
+        performUPClosed()
     End Sub
 
     Private Sub ButtonDownClosed_Click(sender As System.Object, e As System.EventArgs) Handles ButtonDownClosed.Click
-        Dim _bool As Boolean = performDOWNClosed()
+        performDOWNClosed()
     End Sub
 
     Private Sub ButtonTopClosed_Click(sender As Object, e As System.EventArgs) Handles ButtonTopClosed.Click
         ' dipli
-        While ((performUPClosed()))
+        While performUPClosed()
         End While
     End Sub
 
     Private Sub ButtonBottomClosed_Click(sender As Object, e As System.EventArgs) Handles ButtonBottomClosed.Click
         ' dipli
-        While ((performDOWNClosed()))
+        While performDOWNClosed()
         End While
     End Sub
 
@@ -198,8 +197,7 @@ Partial Public Class frmMain
 
     Private Sub ButtonRemoveAllClosed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveAllClosed.Click
         Try
-            Dim cnt As Integer = MMDLsClosed.Count
-            MMDLsClosed.RemoveRange(0, cnt)
+            MMDLsClosed.RemoveRange(0, MMDLsClosed.Count)
             btnCancel_Click(New Object, New System.EventArgs)
             loadAnimationList(2)
         Catch ex As Exception
@@ -276,22 +274,22 @@ Partial Public Class frmMain
     ''' with list number 3.
     ''' </summary>
     Private Sub ButtonUpOnDuty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUpOnDuty.Click
-        Dim _bool As Boolean = performUPOnDuty()
+        performUPOnDuty()
     End Sub
 
     Private Sub ButtonDownOnDuty_Click(sender As System.Object, e As System.EventArgs) Handles ButtonDownOnDuty.Click
-        Dim _bool As Boolean = performDOWNOnDuty()
+        performDOWNOnDuty()
     End Sub
 
     Private Sub ButtonTopOnDuty_Click(sender As Object, e As System.EventArgs) Handles ButtonTopOnDuty.Click
         ' dipli
-        While ((performUPOnDuty()))
+        While performUPOnDuty()
         End While
     End Sub
 
     Private Sub ButtonBottomOnDuty_Click(sender As Object, e As System.EventArgs) Handles ButtonBottomOnDuty.Click
         ' dipli
-        While ((performDOWNOnDuty()))
+        While performDOWNOnDuty()
         End While
     End Sub
 
@@ -306,8 +304,7 @@ Partial Public Class frmMain
 
     Private Sub ButtonRemoveAllOnDuty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveAllOnDuty.Click
         Try
-            Dim cnt As Integer = MMDLsOnDuty.Count
-            MMDLsOnDuty.RemoveRange(0, cnt)
+            MMDLsOnDuty.RemoveRange(0, MMDLsOnDuty.Count)
             btnCancel_Click(New Object, New System.EventArgs)
             loadAnimationList(3)
         Catch ex As Exception
@@ -383,22 +380,22 @@ Partial Public Class frmMain
     ''' number 4.
     ''' </summary>
     Private Sub ButtonUp4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUp4.Click
-        Dim _bool As Boolean = performUP4()
+        performUP4()
     End Sub
 
     Private Sub ButtonDown4_Click(sender As System.Object, e As System.EventArgs) Handles ButtonDown4.Click
-        Dim _bool As Boolean = performDOWN4()
+        performDOWN4()
     End Sub
 
     Private Sub ButtonTop4_Click(sender As Object, e As System.EventArgs) Handles ButtonTop4.Click
         ' dipli
-        While ((performUP4()))
+        While performUP4()
         End While
     End Sub
 
     Private Sub ButtonBottom4_Click(sender As Object, e As System.EventArgs) Handles ButtonBottom4.Click
         ' dipli
-        While ((performDOWN4()))
+        While performDOWN4()
         End While
     End Sub
 
@@ -413,8 +410,7 @@ Partial Public Class frmMain
 
     Private Sub ButtonRemoveAll4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveAll4.Click
         Try
-            Dim cnt As Integer = MMDLs4.Count
-            MMDLs4.RemoveRange(0, cnt)
+            MMDLs4.RemoveRange(0, MMDLs4.Count)
             btnCancel_Click(New Object, New System.EventArgs)
             loadAnimationList(4)
         Catch ex As Exception
@@ -490,22 +486,22 @@ Partial Public Class frmMain
     ''' number 5.
     ''' </summary>
     Private Sub ButtonUp5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUp5.Click
-        Dim _bool As Boolean = performUP5()
+        performUP5()
     End Sub
 
     Private Sub ButtonDown5_Click(sender As System.Object, e As System.EventArgs) Handles ButtonDown5.Click
-        Dim _bool As Boolean = performDOWN5()
+        performDOWN5()
     End Sub
 
     Private Sub ButtonTop5_Click(sender As Object, e As System.EventArgs) Handles ButtonTop5.Click
         ' dipli
-        While ((performUP5()))
+        While performUP5()
         End While
     End Sub
 
     Private Sub ButtonBottom5_Click(sender As Object, e As System.EventArgs) Handles ButtonBottom5.Click
         ' dipli
-        While ((performDOWN5()))
+        While performDOWN5()
         End While
     End Sub
 
@@ -520,8 +516,7 @@ Partial Public Class frmMain
 
     Private Sub ButtonRemoveAll5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveAll5.Click
         Try
-            Dim cnt As Integer = MMDLs5.Count
-            MMDLs5.RemoveRange(0, cnt)
+            MMDLs5.RemoveRange(0, MMDLs5.Count)
             btnCancel_Click(New Object, New System.EventArgs)
             loadAnimationList(5)
         Catch ex As Exception
