@@ -398,14 +398,14 @@ again:
             End If
             ' The frame is SOH, "Z", the sign address, STX, the command "F%" and EOT. A reply
             ' between STX and ETX that starts with "E%" counts as a pass.
-            Dim str = Chr(1) & "Z" & device.Address & Chr(2) & "F%" & Chr(4)
+            Dim cmdCheckLink = Chr(1) & "Z" & device.Address & Chr(2) & "F%" & Chr(4)
             Try
-                Dim st As String = device.readFromDevice(str)
+                Dim linkReply As String = device.readFromDevice(cmdCheckLink)
                 ' The length includes the ETX character itself. Only the first two characters
                 ' after STX are compared below, so a reply with no STX or ETX throws and is
                 ' handled by the catch.
-                st = st.Substring(st.IndexOf(Chr(2)) + 1, st.IndexOf(Chr(3)) - st.IndexOf(Chr(2)))
-                If st.Substring(0, 2) <> "E%" Then
+                linkReply = linkReply.Substring(linkReply.IndexOf(Chr(2)) + 1, linkReply.IndexOf(Chr(3)) - linkReply.IndexOf(Chr(2)))
+                If linkReply.Substring(0, 2) <> "E%" Then
                     device.justCloseCommunication()
                     GoTo again
                 End If
@@ -439,7 +439,7 @@ again:
     End Function
 
     Private Sub DeviceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeviceToolStripMenuItem.Click
-        Dim f = New frmSettingDevice
+        Dim settingsDialog = New frmSettingDevice
         Me.BackColor = Color.Gray
         GroupBoxAnimations.BackColor = Color.Gray
         GroupBox1.BackColor = Color.Gray
@@ -450,12 +450,12 @@ again:
         GroupBoxScenario5.BackColor = Color.Gray
         ' The label's colour shows connection status, so it is saved and put back instead of being
         ' reset to Control.
-        Dim c = lblDeviceInfo.BackColor
+        Dim deviceInfoColor = lblDeviceInfo.BackColor
         lblDeviceInfo.BackColor = Color.Gray
-        f.StartPosition = FormStartPosition.CenterParent
+        settingsDialog.StartPosition = FormStartPosition.CenterParent
         ' ShowDialog returns a DialogResult. OK and Cancel have the same numeric values as
         ' MsgBoxResult.Ok and MsgBoxResult.Cancel, which is what the Select below relies on.
-        Dim g As MsgBoxResult = f.ShowDialog()
+        Dim dialogResult As MsgBoxResult = settingsDialog.ShowDialog()
         Me.Refresh()
         Me.BackColor = SystemColors.Control
         GroupBoxAnimations.BackColor = SystemColors.Control
@@ -465,9 +465,9 @@ again:
         GroupBoxScenarioWhenPharmacyOnDuty.BackColor = SystemColors.Control
         GroupBoxScenario4.BackColor = SystemColors.Control
         GroupBoxScenario5.BackColor = SystemColors.Control
-        lblDeviceInfo.BackColor = c
+        lblDeviceInfo.BackColor = deviceInfoColor
 
-        Select Case g
+        Select Case dialogResult
             Case MsgBoxResult.Ok
 
                 Me.Cursor = Cursors.WaitCursor
@@ -485,30 +485,29 @@ again:
         Me.Cursor = Cursors.Default
     End Sub
     Private Function TstDeviceConnected(Optional ByVal noMessages As Boolean = False) As Boolean
-        Dim c = 0
-        Dim a = device.Address
+        Dim answered = 0
+        Dim baseAddress = device.Address
         ' Checks device.No consecutive hex addresses starting at the base address. For example,
         ' base "0A" with No = 3 tests "0A", "0B" and "0C".
         For i As Int16 = 0 To device.No - 1
-            device.Address = convHex(Hex(CInt("&H" & a) + i), 2)
-            Dim str As String = Chr(1) & "Z" & device.Address & Chr(2) & "FC" & Chr(4)
+            device.Address = convHex(Hex(CInt("&H" & baseAddress) + i), 2)
             If device.testDeviceConnection(noMessages) = True Then
-                c += 1
+                answered += 1
             End If
             ' The base address is restored after each probe, so later commands still use the first
             ' sign's address.
-            device.Address = a
+            device.Address = baseAddress
         Next
         ' Green and a True tag only when every sign answered. The caller enables the upload button
         ' from this result.
-        If c = device.No Then
+        If answered = device.No Then
             lblDeviceInfo.BackColor = Color.Green
-            lblDeviceInfo.Text = c & "/" & device.No & " ΣΥΣΚΕΥΕΣ ΑΝΙΧΝΕΥΤΗΚΑΝ ΚΑΙ ΛΕΙΤΟΥΡΓΟΥΝ"
+            lblDeviceInfo.Text = answered & "/" & device.No & " ΣΥΣΚΕΥΕΣ ΑΝΙΧΝΕΥΤΗΚΑΝ ΚΑΙ ΛΕΙΤΟΥΡΓΟΥΝ"
             lblDeviceInfo.Tag = True
             CheckSignalStrengthToolStripMenuItem.Enabled = True
         Else
             lblDeviceInfo.BackColor = Color.Maroon
-            lblDeviceInfo.Text = c & "/" & device.No & " ΣΥΣΚΕΥΕΣ ΑΝΙΧΝΕΥΤΗΚΑΝ! Οι υπόλοιπες δεν μπορούν να ανιχνευτούν."
+            lblDeviceInfo.Text = answered & "/" & device.No & " ΣΥΣΚΕΥΕΣ ΑΝΙΧΝΕΥΤΗΚΑΝ! Οι υπόλοιπες δεν μπορούν να ανιχνευτούν."
             lblDeviceInfo.Tag = False
             CheckSignalStrengthToolStripMenuItem.Enabled = False
         End If

@@ -83,10 +83,10 @@ Partial Public Class frmMain
                     Loop While receivedMessage.IndexOf(Hex(animationFile(i - 1).CRC)) <= 0
                 End If
             Next
-            Return 1
+            Return True
         Catch ex As Exception
             device.disconnectDevice(True)
-            Return 0
+            Return False
         End Try
 
 
@@ -105,31 +105,26 @@ Partial Public Class frmMain
     End Sub
     Private Sub uploadFileToDevice(ByVal path As String, ByVal deviceFilePath As String)
 
-        Dim debugMessage As String
+        Dim packetsToSend As String
         Dim allFileData As String
-        Dim readData As String
         Dim receivedMessage As String
-        Dim counter As Int16
-        Dim receiveCounter As Int16
+        Dim packetArrivalID As Int16
+        Dim retries As Int16
         Dim tempData As String
         Dim packetSize As Int32
         Dim myPacket As New clsPacket
         Dim myData() As Byte
 
-        debugMessage = New String("")
-
         myData = My.Computer.FileSystem.ReadAllBytes(path)
 
-        allFileData = New String("")
+        allFileData = ""
         ' Each byte becomes its Hex text passed through convHex with width 2 before framing.
         For i As Integer = 0 To myData.Length - 1
             allFileData += convHex(Hex(myData(i)), 2)
         Next
 
-        readData = allFileData
-
         ' The loop below splits this result into frames at each Chr(4).
-        debugMessage = myPacket.FrameCreationW(device.Address, calcTypecd(device.DeviceType), readData, 1, "N"c, "C"c, deviceFilePath)
+        packetsToSend = myPacket.FrameCreationW(device.Address, calcTypecd(device.DeviceType), allFileData, 1, "N"c, "C"c, deviceFilePath)
 
         Dim messageStartToDevice = Chr(1) & "Z" & convHex(device.Address, 2) & Chr(2) & "SP" & Chr(4)
         Dim messageGetFromDevice = Chr(1) & "Z" & convHex(device.Address, 2) & Chr(2) & "GP" & Chr(4)
@@ -138,17 +133,17 @@ Partial Public Class frmMain
         ' reply.
         device.writeToDevice(messageStartToDevice)
 
-        counter = 2
-        receiveCounter = 5
+        packetArrivalID = 2
+        retries = 5
         ' The 240 character chunk size applies only to RF transfers.
         packetSize = 240
-        Do While debugMessage.Length > 0
+        Do While packetsToSend.Length > 0
 
-            Dim currentPacket As New String("")
-            Dim tempPacket As New String("")
+            Dim currentPacket As String
+            Dim wholePacket As String
             ' Frames are cut at each Chr(4), which stays as the last character of the frame sent.
-            currentPacket = debugMessage.Substring(0, debugMessage.IndexOf(Chr(4)) + 1)
-            tempPacket = currentPacket
+            currentPacket = packetsToSend.Substring(0, packetsToSend.IndexOf(Chr(4)) + 1)
+            wholePacket = currentPacket
             Do
                 receivedMessage = ""
                 If device.RFCommunication Then
@@ -170,7 +165,7 @@ Partial Public Class frmMain
                         If My.Settings.RFCommunication Then Thread.Sleep(600)
                     Loop
                     ' The full frame is put back so that a retry resends it from the start.
-                    currentPacket = tempPacket
+                    currentPacket = wholePacket
                     receivedMessage = device.readFromDevice(messageGetFromDevice)
                     Thread.Sleep(100)
                     If My.Settings.RFCommunication Then Thread.Sleep(600)
@@ -181,29 +176,30 @@ Partial Public Class frmMain
                     Thread.Sleep(100)
                 End If
 
-                ' A frame counts as accepted only when the reply contains "SP" followed by counter
-                ' in hex, passed through convHex with width 4. The expected number starts at 2,
-                ' rises by 2 per accepted frame and by 1 per missed reply. For example, if the
-                ' first frame is missed once and then matched at 3, the second frame waits for 5.
-                If receivedMessage.IndexOf("SP" & device.convHex(Hex(counter), 4)) >= 0 Then
-                    counter += 2
-                    receiveCounter = 5
+                ' A frame counts as accepted only when the reply contains "SP" followed by
+                ' packetArrivalID in hex, passed through convHex with width 4. The expected number
+                ' starts at 2, rises by 2 per accepted frame and by 1 per missed reply. For example,
+                ' if the first frame is missed once and then matched at 3, the second frame waits
+                ' for 5.
+                If receivedMessage.IndexOf("SP" & device.convHex(Hex(packetArrivalID), 4)) >= 0 Then
+                    packetArrivalID += 2
+                    retries = 5
                     Exit Do
                 Else
-                    counter += 1
-                    ' receiveCounter starts at 5 and is reset to 5 after each accepted frame, so
+                    packetArrivalID += 1
+                    ' retries starts at 5 and is reset to 5 after each accepted frame, so
                     ' one frame may miss six replies. The sixth miss throws and ends the whole
                     ' upload, and frames already written stay on the device.
-                    If receiveCounter = 0 Then
+                    If retries = 0 Then
                         Throw New Exception("Could Not Upload File To Device")
                     Else
-                        receiveCounter -= 1
+                        retries -= 1
                     End If
                 End If
                 Thread.Sleep(100)
                 If My.Settings.RFCommunication Then Thread.Sleep(600)
             Loop
-            debugMessage = debugMessage.Remove(0, debugMessage.IndexOf(Chr(4)) + 1)
+            packetsToSend = packetsToSend.Remove(0, packetsToSend.IndexOf(Chr(4)) + 1)
         Loop
     End Sub
 
@@ -211,8 +207,8 @@ Partial Public Class frmMain
         Try
             Dim fileListFileName As String = ""
             Dim sectionName As String = ""
-            Dim bandColor As Boolean = False
-            Dim firmwareFileExtension As String = ""
+            Dim isSmallAnimation As Boolean = False
+            Dim fileExtension As String = ""
 
             Dim animationFileAddress As Int32
             Dim isNewAnimation As Boolean
@@ -227,13 +223,13 @@ Partial Public Class frmMain
                     ' message below.
                     fileListFileName = "Animations.ini"
                     sectionName = "Anim"
-                    firmwareFileExtension = ".cadf"
-                    bandColor = False
+                    fileExtension = ".cadf"
+                    isSmallAnimation = False
                 ElseIf ofdFirmwareFile.SafeFileName.IndexOf(".madf") > 0 Then
                     fileListFileName = "Animations_Small.ini"
                     sectionName = "AnimSmall"
-                    firmwareFileExtension = ".madf"
-                    bandColor = True
+                    fileExtension = ".madf"
+                    isSmallAnimation = True
                 Else
                     Throw New Exception("Not an animation file")
                 End If
@@ -287,7 +283,7 @@ Partial Public Class frmMain
 
 
                 'Copy the file also in the computer library.
-                My.Computer.FileSystem.CopyFile(ofdFirmwareFile.FileName, Application.StartupPath & "\Animations\" & sectionName & animationFileAddress & firmwareFileExtension, True)
+                My.Computer.FileSystem.CopyFile(ofdFirmwareFile.FileName, Application.StartupPath & "\Animations\" & sectionName & animationFileAddress & fileExtension, True)
 
                 'Add a line in the respective animation entries library file (Animations or Animations_Small).
                 If isNewAnimation Then
@@ -295,7 +291,7 @@ Partial Public Class frmMain
                     ' rewritten through modifyExistingEntry.
                     My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\Animations\" & fileListFileName, sectionName & animationFileAddress & "=" & ofdFirmwareFile.SafeFileName & vbCrLf, True)
                 Else
-                    modifyExistingEntry(animationFileAddress, ofdFirmwareFile.SafeFileName, bandColor)
+                    modifyExistingEntry(animationFileAddress, ofdFirmwareFile.SafeFileName, isSmallAnimation)
                 End If
 
                 'Refresh the animation library lists with the new entry.
