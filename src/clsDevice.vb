@@ -43,9 +43,6 @@ Public Class clsDevice
     Public RFCommunication As Boolean
     Public BTCommunication As Boolean
     Public DevConnected As Boolean = False
-    Private Buffer() As Byte
-    Private InBuff(512) As Byte
-    Private tks As String
 
 #Region "Communication Functions"
 

@@ -2,35 +2,35 @@ Public Class frmSetPassword
 
     Private Sub ButtonSetNewPassword_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSetNewPassword.Click
 
-        Dim oldAddress As String = LEDCross.frmMain.device.Address
+        Dim oldAddress As String = frmMain.device.Address
         Dim i As Short
-        Dim tempPassword As String = "01020304"
+        Dim newPassword As String = "01020304"
 
         Me.Cursor = Cursors.WaitCursor
 
-        For i = 0 To LEDCross.frmMain.device.No - 1
+        For i = 0 To frmMain.device.No - 1
             ' Units sit at consecutive hex addresses, e.g. base "0A" with i = 2 gives Hex(12) =
             ' "C".
-            LEDCross.frmMain.device.Address = LEDCross.frmMain.device.convHex(Hex(CInt("&H" & oldAddress) + i), 2)
+            frmMain.device.Address = frmMain.device.convHex(Hex(CInt("&H" & oldAddress) + i), 2)
 
-            tempPassword = LEDCross.frmMain.device.convHex(Hex(NumericUpDownPasswordPart1.Value), 2) & _
-                            LEDCross.frmMain.device.convHex(Hex(NumericUpDownPasswordPart2.Value), 2) & _
-                            LEDCross.frmMain.device.convHex(Hex(NumericUpDownPasswordPart3.Value), 2) & _
-                            LEDCross.frmMain.device.convHex(Hex(NumericUpDownPasswordPart4.Value), 2)
-            LEDCross.frmMain.device.setPassword(tempPassword)
-            LEDCross.frmMain.device.disconnectDevice(True)
+            newPassword = frmMain.device.convHex(Hex(NumericUpDownPasswordPart1.Value), 2) & _
+                          frmMain.device.convHex(Hex(NumericUpDownPasswordPart2.Value), 2) & _
+                          frmMain.device.convHex(Hex(NumericUpDownPasswordPart3.Value), 2) & _
+                          frmMain.device.convHex(Hex(NumericUpDownPasswordPart4.Value), 2)
+            frmMain.device.setPassword(newPassword)
+            frmMain.device.disconnectDevice(True)
             ' Restore the base address so the next unit's address, and the reconnect below, start
             ' from it.
-            LEDCross.frmMain.device.Address = oldAddress
+            frmMain.device.Address = oldAddress
         Next
 
         ' If device.No is zero the loop never runs, so the default "01020304" is what gets stored.
-        LEDCross.frmMain.device.Password = tempPassword
-        My.Settings.Password = LEDCross.frmMain.device.Password
+        frmMain.device.Password = newPassword
+        My.Settings.Password = frmMain.device.Password
 
         My.Settings.Save()
 
-        LEDCross.frmMain.device.connectDevice(True, False)
+        frmMain.device.connectDevice(True, False)
 
         Me.Cursor = Cursors.Default
 
@@ -39,10 +39,10 @@ Public Class frmSetPassword
     Private Sub frmSetPassword_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Password must hold at least eight hex characters, two per part, or Substring throws.
-        NumericUpDownPasswordPart1.Value = CInt("&H" & LEDCross.frmMain.device.Password.Substring(0, 2))
-        NumericUpDownPasswordPart2.Value = CInt("&H" & LEDCross.frmMain.device.Password.Substring(2, 2))
-        NumericUpDownPasswordPart3.Value = CInt("&H" & LEDCross.frmMain.device.Password.Substring(4, 2))
-        NumericUpDownPasswordPart4.Value = CInt("&H" & LEDCross.frmMain.device.Password.Substring(6, 2))
+        NumericUpDownPasswordPart1.Value = CInt("&H" & frmMain.device.Password.Substring(0, 2))
+        NumericUpDownPasswordPart2.Value = CInt("&H" & frmMain.device.Password.Substring(2, 2))
+        NumericUpDownPasswordPart3.Value = CInt("&H" & frmMain.device.Password.Substring(4, 2))
+        NumericUpDownPasswordPart4.Value = CInt("&H" & frmMain.device.Password.Substring(6, 2))
 
     End Sub
 

@@ -1,5 +1,4 @@
 Imports System.IO.Ports
-Imports System.Data.OleDb
 
 
 Public Class frmSettingDevice
