@@ -290,14 +290,14 @@ Partial Public Class frmMain
 
         'Find the line that starts with cadf (the filename)
         For i As Integer = 0 To tempList.Count - 1
-            Dim tempString2 As String = CStr(tempList.Item(i))
-            Dim tempIndex As Integer = tempString2.IndexOf("=")
-            Dim tempString3 As String = tempString2.Substring(4, tempIndex - 4)
-            Dim tempNumber As Integer = CInt(tempString3)
-            If tempNumber = whichEntry Then
-                Dim tempString4 As String = tempString2.Remove(5 + tempString3.Length)
-                Dim tempString5 As String = tempString4.Insert(5 + tempString3.Length, "FileInMemoryDoesNotExist.cadf")
-                tempList.Item(i) = tempString5
+            Dim line As String = CStr(tempList.Item(i))
+            Dim equalsIndex As Integer = line.IndexOf("=")
+            Dim numberText As String = line.Substring(4, equalsIndex - 4)
+            Dim entryNumber As Integer = CInt(numberText)
+            If entryNumber = whichEntry Then
+                Dim entryKey As String = line.Remove(5 + numberText.Length)
+                Dim placeholderLine As String = entryKey.Insert(5 + numberText.Length, "FileInMemoryDoesNotExist.cadf")
+                tempList.Item(i) = placeholderLine
             End If
         Next
         Dim fileListWriter As New StreamWriter(Application.StartupPath & "\Animations\Animations.ini", False, System.Text.Encoding.Default)
@@ -328,14 +328,14 @@ Partial Public Class frmMain
 
         'Find the line that starts with cadf (the filename)
         For i As Integer = 0 To tempList.Count - 1
-            Dim tempString2 As String = CStr(tempList.Item(i))
-            Dim tempIndex As Integer = tempString2.IndexOf("=")
-            Dim tempString3 As String = tempString2.Substring(9, tempIndex - 9)
-            Dim tempNumber As Integer = CInt(tempString3)
-            If tempNumber = whichEntry Then
-                Dim tempString4 As String = tempString2.Remove(10 + tempString3.Length)
-                Dim tempString5 As String = tempString4.Insert(10 + tempString3.Length, "FileInMemoryDoesNotExist.madf")
-                tempList.Item(i) = tempString5
+            Dim line As String = CStr(tempList.Item(i))
+            Dim equalsIndex As Integer = line.IndexOf("=")
+            Dim numberText As String = line.Substring(9, equalsIndex - 9)
+            Dim entryNumber As Integer = CInt(numberText)
+            If entryNumber = whichEntry Then
+                Dim entryKey As String = line.Remove(10 + numberText.Length)
+                Dim placeholderLine As String = entryKey.Insert(10 + numberText.Length, "FileInMemoryDoesNotExist.madf")
+                tempList.Item(i) = placeholderLine
             End If
         Next
         Dim fileListWriter As New StreamWriter(Application.StartupPath & "\Animations\Animations_Small.ini", False, System.Text.Encoding.Default)
