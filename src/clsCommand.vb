@@ -33,7 +33,7 @@ Public Class clsCommand
                             lastBlock = 0
                             BlockNumber = lastBlock
                             ' A single block is numbered 0000. Block numbers are four hex digits.
-                            cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber), 4) & DataField)
+                            cmdWriteFiles.Add("W" & FileType & MemoryType & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber), 4) & DataField)
                         ElseIf lastBlock > 0 Then
                             Dim outString As String
                             ' Multi-block files number from 0001. After the loop BlockNumber
@@ -41,10 +41,10 @@ Public Class clsCommand
                             ' gives 0001, 0002 and 0003, which holds the last 50.
                             For BlockNumber = 0 To lastBlock - 1
                                 outString = DataField.Substring(200 * BlockNumber, 200)
-                                cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
+                                cmdWriteFiles.Add("W" & FileType & MemoryType & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
                             Next
                             outString = DataField.Substring(200 * lastBlock)
-                            cmdWriteFiles.Add("W" & CStr(FileType) & CStr(MemoryType) & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
+                            cmdWriteFiles.Add("W" & FileType & MemoryType & convHex(Hex(FileNumber), 2) & convHex(Hex(BlockNumber + 1), 4) & outString)
                         Else
                             MsgBox("Negative Message Number!", MsgBoxStyle.Critical, "Error Code:C0001x0")
                         End If
@@ -62,18 +62,18 @@ Public Class clsCommand
                 If lastBlock <= 0 Then
                     lastBlock = 0
                     BlockNumber = lastBlock
-                    cmdWriteFiles.Add("W" & CStr(FileType) & filePath & Chr(32) & convHex(Hex(BlockNumber), 4) & DataField)
+                    cmdWriteFiles.Add("W" & FileType & filePath & Chr(32) & convHex(Hex(BlockNumber), 4) & DataField)
                 ElseIf lastBlock > 0 Then
                     Dim outString As String
                     For BlockNumber = 0 To lastBlock - 1
                         outString = DataField.Substring(400 * BlockNumber, 400)
-                        cmdWriteFiles.Add("W" & CStr(FileType) & filePath & Chr(32) & convHex(Hex(BlockNumber + 1), 4) & outString)
+                        cmdWriteFiles.Add("W" & FileType & filePath & Chr(32) & convHex(Hex(BlockNumber + 1), 4) & outString)
                     Next
                     outString = DataField.Substring(400 * lastBlock)
                     ' The last block of a multi-block name file is marked FFFF instead of
                     ' numbered, so 900 characters gives 0001, 0002 and FFFF. A single block still
                     ' uses 0000.
-                    cmdWriteFiles.Add("W" & CStr(FileType) & filePath & Chr(32) & Hex(&HFFFF) & outString)
+                    cmdWriteFiles.Add("W" & FileType & filePath & Chr(32) & Hex(&HFFFF) & outString)
                 End If
             Else
                 MsgBox("Wrong File Type!", MsgBoxStyle.Critical, "Error Code:C0008x0")

@@ -68,16 +68,16 @@ Partial Public Class frmMain
                     ' reply contains the CRC taken from animationFile(i - 1) in hex.
                     Dim message As String = Chr(1) & "Z00" & Chr(2) & "GRflash:\G\" & i & ".adf" & Chr(4)
                     Dim receivedMessage As String = ""
-                    ' counter = 2 allows three reads per animation: two misses count down, and the
+                    ' retries = 2 allows three reads per animation: two misses count down, and the
                     ' third throws so the function returns False.
-                    Dim counter As Int16 = 2
+                    Dim retries As Int16 = 2
                     Do
                         receivedMessage = device.readFromDevice(message)
                         If receivedMessage.IndexOf(Hex(animationFile(i - 1).CRC)) <= 0 Then
-                            If counter = 0 Then
+                            If retries = 0 Then
                                 Throw New Exception("Animation library is not sychronized with the device.")
                             Else
-                                counter -= 1
+                                retries -= 1
                             End If
                         End If
                     Loop While receivedMessage.IndexOf(Hex(animationFile(i - 1).CRC)) <= 0
